@@ -14,6 +14,7 @@ Public Module modControlComm
                ' skipped.
                Select Case typeName
                    Case "TextBoxEx"
+                       CType(cnt, TextBoxEx).SetOldData()
                    Case "ComboBoxEx"
                        CType(cnt, ComboBoxEx).SetOldData()
                    Case "RadioButtonEx"

@@ -104,7 +104,7 @@ Partial Class IniFileSetting
         Me.txtErrMailPath.DispFormat = ""
         Me.txtErrMailPath.EnterFormatNumeric = True
         Me.txtErrMailPath.ErrChangeBackColor = False
-        Me.txtErrMailPath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtErrMailPath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtErrMailPath.Location = New System.Drawing.Point(170, 242)
         Me.txtErrMailPath.Name = "txtErrMailPath"
         Me.txtErrMailPath.NextControl = Nothing
@@ -143,7 +143,7 @@ Partial Class IniFileSetting
         Me.txtTempFilePath.DispFormat = ""
         Me.txtTempFilePath.EnterFormatNumeric = True
         Me.txtTempFilePath.ErrChangeBackColor = False
-        Me.txtTempFilePath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtTempFilePath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtTempFilePath.Location = New System.Drawing.Point(170, 207)
         Me.txtTempFilePath.Name = "txtTempFilePath"
         Me.txtTempFilePath.NextControl = Nothing
@@ -214,7 +214,7 @@ Partial Class IniFileSetting
         Me.txtMailCheckInterval.DispFormat = ""
         Me.txtMailCheckInterval.EnterFormatNumeric = True
         Me.txtMailCheckInterval.ErrChangeBackColor = False
-        Me.txtMailCheckInterval.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Numeric
+        Me.txtMailCheckInterval.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_UINT
         Me.txtMailCheckInterval.Location = New System.Drawing.Point(170, 178)
         Me.txtMailCheckInterval.MaxLength = 3
         Me.txtMailCheckInterval.Name = "txtMailCheckInterval"
@@ -255,7 +255,7 @@ Partial Class IniFileSetting
         Me.txtPop3ServerName.DispFormat = ""
         Me.txtPop3ServerName.EnterFormatNumeric = True
         Me.txtPop3ServerName.ErrChangeBackColor = False
-        Me.txtPop3ServerName.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtPop3ServerName.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtPop3ServerName.Location = New System.Drawing.Point(170, 128)
         Me.txtPop3ServerName.Name = "txtPop3ServerName"
         Me.txtPop3ServerName.NextControl = Nothing
@@ -284,7 +284,7 @@ Partial Class IniFileSetting
         Me.txtMailAccountPass.DispFormat = ""
         Me.txtMailAccountPass.EnterFormatNumeric = True
         Me.txtMailAccountPass.ErrChangeBackColor = False
-        Me.txtMailAccountPass.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtMailAccountPass.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtMailAccountPass.Location = New System.Drawing.Point(170, 103)
         Me.txtMailAccountPass.Name = "txtMailAccountPass"
         Me.txtMailAccountPass.NextControl = Nothing
@@ -313,7 +313,7 @@ Partial Class IniFileSetting
         Me.txtMailAddress.DispFormat = ""
         Me.txtMailAddress.EnterFormatNumeric = True
         Me.txtMailAddress.ErrChangeBackColor = False
-        Me.txtMailAddress.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtMailAddress.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtMailAddress.Location = New System.Drawing.Point(170, 78)
         Me.txtMailAddress.Name = "txtMailAddress"
         Me.txtMailAddress.NextControl = Nothing
@@ -352,7 +352,7 @@ Partial Class IniFileSetting
         Me.txtTitle.DispFormat = ""
         Me.txtTitle.EnterFormatNumeric = True
         Me.txtTitle.ErrChangeBackColor = False
-        Me.txtTitle.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtTitle.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtTitle.Location = New System.Drawing.Point(170, 53)
         Me.txtTitle.Name = "txtTitle"
         Me.txtTitle.NextControl = Nothing
@@ -371,7 +371,7 @@ Partial Class IniFileSetting
         Me.txtMdbFilePath.DispFormat = ""
         Me.txtMdbFilePath.EnterFormatNumeric = True
         Me.txtMdbFilePath.ErrChangeBackColor = False
-        Me.txtMdbFilePath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.Default
+        Me.txtMdbFilePath.InputDataControl = ControlEx.TextBoxEx.E_INPUTDATACONTROL.TYPE_ALL
         Me.txtMdbFilePath.Location = New System.Drawing.Point(170, 28)
         Me.txtMdbFilePath.Name = "txtMdbFilePath"
         Me.txtMdbFilePath.NextControl = Nothing

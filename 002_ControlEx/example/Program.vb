@@ -1,0 +1,5 @@
+Module Program
+    Sub Main()
+        System.Windows.Forms.Application.Run(New ControlEx.frmTest())
+    End Sub
+End Module

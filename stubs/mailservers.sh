@@ -4,7 +4,7 @@
 # mailbox user and password are in stubs/mailuser. Running it again does no harm.
 set -e
 dir=/tmp/ema-mail
-IFS=: read -r user pass < "$(dirname "$0")/mailuser"
+IFS=: read -r user pass < <(grep -v "^#" "$(dirname "$0")/mailuser")
 mkdir -p "$dir/run" "$dir/$user/Maildir/cur" "$dir/$user/Maildir/new" "$dir/$user/Maildir/tmp"
 chown -R mail:mail "$dir/$user"
 echo "$user:{PLAIN}$pass" > "$dir/passwd"

@@ -182,14 +182,11 @@ Public Class TextBoxEx
         Dim objValue As Object = strText
 
         Select Case Me.stuInputDataControl
-            Case E_INPUTDATACONTROL.TYPE_DATE
-                If strText.Length = 8 AndAlso Integer.TryParse(strText, Nothing) AndAlso IsDate(CInt(strText).ToString("0000/00/00")) Then
-                    strText = CInt(strText).ToString("0000/00/00")
-                End If
-                If IsDate(strText) Then objValue = CDate(strText)
-            Case E_INPUTDATACONTROL.TYPE_TIME
-                If strText.Length = 4 AndAlso Integer.TryParse(strText, Nothing) AndAlso IsDate(CInt(strText).ToString("00:00")) Then
-                    strText = CInt(strText).ToString("00:00")
+            Case E_INPUTDATACONTROL.TYPE_DATE, E_INPUTDATACONTROL.TYPE_TIME
+                ' Eight digits become yyyy/MM/dd and four HH:mm, when that makes a date or time.
+                Dim strMask As String = CStr(IIf(Me.stuInputDataControl = E_INPUTDATACONTROL.TYPE_DATE, "0000/00/00", "00:00"))
+                If strText.Length = strMask.Length - strMask.Replace("0", "").Length AndAlso Integer.TryParse(strText, Nothing) AndAlso IsDate(CInt(strText).ToString(strMask)) Then
+                    strText = CInt(strText).ToString(strMask)
                 End If
                 If IsDate(strText) Then objValue = CDate(strText)
             Case E_INPUTDATACONTROL.TYPE_UINT, E_INPUTDATACONTROL.TYPE_INT, E_INPUTDATACONTROL.TYPE_DEC

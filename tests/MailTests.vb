@@ -88,5 +88,6 @@ Public Class MailTests
         Assert.Equal("Reportレ", mail.fHeaderDataConv("=?UTF-8?Q?Report=E3=83=AC?="))
         Assert.Equal("plain", mail.fHeaderDataConv("<plain>"))
         Assert.Equal(System.Text.Encoding.UTF8.GetBytes("aé b"), mail.fQuotedPrintable("a=C3=" & vbCrLf & "=A9 b"))
+        Assert.Equal(System.Text.Encoding.UTF8.GetBytes("café"), mail.fQuotedPrintable("caf=C3=A9"))
     End Sub
 End Class

@@ -254,8 +254,9 @@ Public Class Pop3Mail
         s = strTerget.Replace("=" + vbCrLf, "").Replace("=" + vbCr, "").Replace("=" + vbLf, "").Split("="c)
 
         '最初の文字列はそのまま連結
-        strEnc = String.Empty
-        For Each d As String In s
+        sb.Append(s(0))
+        strEnc = "="
+        For Each d As String In s.Skip(1)
             If d.Length < 2 Then
                 sb.Append(d)
                 Continue For

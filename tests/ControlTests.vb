@@ -196,6 +196,9 @@ Public Class ControlTests
             Assert.Equal(Color.Blue.ToArgb(), paint(0, DrawItemState.Selected))
             Assert.Equal(Color.Green.ToArgb(), paint(0, DrawItemState.None))
             Assert.Equal(SystemColors.Control.ToArgb(), paint(1, DrawItemState.None))
+            ' The selected caption is drawn in the default white.
+            paint(0, DrawItemState.Selected)
+            Assert.Contains(Enumerable.Range(0, 800).Select(Function(i) picture.GetPixel(i Mod 40, i \ 40)), Function(c) c.GetBrightness() > 0.9)
         End Using
     End Sub
 

@@ -71,13 +71,19 @@ Public Class GridTests
             grid.CancelEdit()
             grid.EndEdit()
 
-            ' A data error with an exception is shown; one without reaches DataError handlers.
+            ' A data error with an exception is shown and selects the editor's text; one without
+            ' reaches DataError handlers.
             Dim errors As Integer = 0
             AddHandler grid.DataError, Sub() errors += 1
-            Dim shown As List(Of String) = MessageBoxes(Sub() CallPrivate(grid, "OnDataError", False, New DataGridViewDataErrorEventArgs(New FormatException("bad"), 1, 0, DataGridViewDataErrorContexts.Commit)))
+            Dim editor2 As ComboBox = CType(BeginEdit(grid, grid(0, 0)), ComboBox)
+            editor2.Text = "Two"
+            Dim shown As List(Of String) = MessageBoxes(Sub() CallPrivate(grid, "OnDataError", False, New DataGridViewDataErrorEventArgs(New FormatException("bad"), 0, 0, DataGridViewDataErrorContexts.Commit)))
             Assert.Equal(1, shown.Count)
-            Assert.Contains("(列：1, 行：0)", shown(0))
+            Assert.Contains("(列：0, 行：0)", shown(0))
             Assert.Contains("bad", shown(0))
+            Assert.Equal(3, editor2.SelectionLength)
+            grid.CancelEdit()
+            grid.EndEdit()
             CallPrivate(grid, "OnDataError", False, New DataGridViewDataErrorEventArgs(Nothing, 1, 0, DataGridViewDataErrorContexts.Commit))
             Assert.Equal(1, errors)
 
@@ -90,6 +96,17 @@ Public Class GridTests
             Assert.Equal(0, changes)
             grid(2, 0).Value = "y"
             Assert.Equal(1, changes)
+
+            ' After a rejected entry's error box, Tab keeps the corrected entry and Escape cancels.
+            grid.Columns("price").ValueType = GetType(Decimal)
+            For Each key As Keys In {Keys.Tab, Keys.Escape}
+                grid(2, 0).Value = 1D
+                BeginEdit(grid, grid(2, 0)).Text = "abc"
+                Assert.Equal(1, MessageBoxes(Sub() CallPrivate(grid, "ProcessDialogKey", Keys.Tab)).Count)
+                grid.EditingControl.Text = "12"
+                CallPrivate(grid, "ProcessDialogKey", key)
+                Assert.Equal(If(key = Keys.Tab, 12D, 1D), grid(2, 0).Value)
+            Next
         End Using
     End Sub
 

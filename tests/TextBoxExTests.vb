@@ -3,9 +3,10 @@ Imports ControlEx.TextBoxEx
 
 Public Class TextBoxExTests
 
-    Private Shared Function Accepts(ByVal box As TextBoxEx, ByVal text As String, ByVal key As Char) As Boolean
+    Private Shared Function Accepts(ByVal box As TextBoxEx, ByVal text As String, ByVal key As Char, Optional ByVal selectAll As Boolean = False) As Boolean
         box.Text = text
-        box.SelectionStart = text.Length
+        box.SelectionStart = If(selectAll, 0, text.Length)
+        box.SelectionLength = If(selectAll, text.Length, 0)
         Dim e As New KeyPressEventArgs(key)
         CallPrivate(box, "OnKeyPress", e)
         Return Not e.Handled
@@ -38,10 +39,10 @@ Public Class TextBoxExTests
             Assert.Equal({True, True, False, False, False}, {Accepts(box, "1", "5"c), Accepts(box, "1", ChrW(8)), Accepts(box, "1", "a"c), Accepts(box, "", "-"c), Accepts(box, "1", "."c)})
 
             form.RadioButtonEx3.Checked = True
-            Assert.Equal({True, False, False}, {Accepts(box, "", "-"c), Accepts(box, "1", "-"c), Accepts(box, "1", "."c)})
+            Assert.Equal({True, False, False, True}, {Accepts(box, "", "-"c), Accepts(box, "1", "-"c), Accepts(box, "1", "."c), Accepts(box, "-5", "-"c, True)})
 
             form.RadioButtonEx4.Checked = True
-            Assert.Equal({True, True, False}, {Accepts(box, "", "-"c), Accepts(box, "1", "."c), Accepts(box, "1.5", "."c)})
+            Assert.Equal({True, True, False, True}, {Accepts(box, "", "-"c), Accepts(box, "1", "."c), Accepts(box, "1.5", "."c), Accepts(box, "1.5", "."c, True)})
 
             form.RadioButtonEx5.Checked = True
             Assert.Equal({True, False, False}, {Accepts(box, "2026/12", "/"c), Accepts(box, "2026/12/1", "/"c), Accepts(box, "1", ":"c)})

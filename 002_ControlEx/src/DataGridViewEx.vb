@@ -396,11 +396,12 @@ Partial Public Class DataGridViewEx
     End Sub
     ''' <summary>
     ''' When the grid gains focus with nothing selected, the current cell is cleared so no cell
-    ''' starts out current. This method always calls the base, whatever StopEvent is.
+    ''' starts out current; while an editor is shown the current cell stays. This method always
+    ''' calls the base, whatever StopEvent is.
     ''' </summary>
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         '\\ Select Cell.//
-        If Me.SelectedCells.Count = 0 Then Me.CurrentCell = Nothing
+        If Me.SelectedCells.Count = 0 AndAlso Me.EditingControl Is Nothing Then Me.CurrentCell = Nothing
 
         '\\ <Base> ::Call Base Class Event.//
         MyBase.OnEnter(e)

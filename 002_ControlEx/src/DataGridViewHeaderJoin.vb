@@ -412,9 +412,12 @@ Public Class DataGridViewHeaderJoin
                     "エラーが発生しました", _
                     MessageBoxButtons.OK, _
                     MessageBoxIcon.Error)
-            ' This cast assumes that the editing control derives from TextBox, as the grid's text
-            ' box editing control does.
-            If Not IsNothing(EditingControl) Then DirectCast(EditingControl, TextBox).SelectAll()
+            ' The editor's text is selected for retyping, whether it is a text box or a combo box.
+            If TypeOf EditingControl Is TextBox Then
+                DirectCast(EditingControl, TextBox).SelectAll()
+            ElseIf TypeOf EditingControl Is ComboBox Then
+                DirectCast(EditingControl, ComboBox).SelectAll()
+            End If
         Else
             If bolStopEvent = False Then MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
         End If

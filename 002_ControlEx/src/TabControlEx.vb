@@ -22,7 +22,7 @@ Public Class TabControlEx
 
     '選択時TabContorol背景色、文字色デフォルト設定
     Private objTabColor As System.Drawing.Color = System.Drawing.Color.Red
-    Private objTabTextColor As System.Drawing.Color
+    Private objTabTextColor As System.Drawing.Color = System.Drawing.Color.White
     Private objTabProperty As TabControlInfo()
 
 

@@ -69,24 +69,26 @@ Public Class TextBoxEx
 
     Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
         If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_ALL Then
+            ' The key replaces the selection, so the checks look at the text without it.
+            Dim strRest As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
             Select Case e.KeyChar
                 Case "0"c To "9"c, Microsoft.VisualBasic.ChrW(8)
                 Case "-"c
                     ' Only a leading minus, and only once.
                     If (Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_INT AndAlso Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DEC) _
-                        OrElse Me.SelectionStart <> 0 OrElse Me.Text.IndexOf("-"c) >= 0 Then
+                        OrElse Me.SelectionStart <> 0 OrElse strRest.IndexOf("-"c) >= 0 Then
                         e.Handled = True
                     End If
                 Case "."c
-                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DEC OrElse Me.Text.IndexOf("."c) >= 0 Then
+                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DEC OrElse strRest.IndexOf("."c) >= 0 Then
                         e.Handled = True
                     End If
                 Case "/"c
-                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DATE OrElse Me.Text.Split("/"c).Length >= 3 Then
+                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DATE OrElse strRest.Split("/"c).Length >= 3 Then
                         e.Handled = True
                     End If
                 Case ":"c
-                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_TIME OrElse Me.Text.Split(":"c).Length >= 3 Then
+                    If Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_TIME OrElse strRest.Split(":"c).Length >= 3 Then
                         e.Handled = True
                     End If
                 Case Else

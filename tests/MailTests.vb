@@ -35,6 +35,26 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub CheckOfMoreThanHundredMailsTakesEachOnce()
+        NewDatabase()
+        For i As Integer = 1 To 101
+            Deliver(ReportMail(Sender, "ReportMakerReport"))
+        Next
+        Using form As New EMA.MainForm()
+            form.Show()
+            For Each delete As Boolean In {False, True}
+                If Directory.Exists(readFolder) Then Directory.Delete(readFolder, True)
+                form.chkMailDel.Checked = delete
+                MessageBoxes(Sub() form.btnRcvMail.PerformClick())
+                Assert.StartsWith("count:101" & vbCrLf, form.lblMsg.Text)
+                ' Each mail of an unregistered sender stays in the read-mail folder.
+                Assert.Equal(101, Directory.GetFiles(readFolder).Length)
+                Assert.Equal(If(delete, 0, 101), Mailbox().Count)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutoCheckFilesWithoutMessageAndShowsErrorWhenLoginFails()
         Dim db As String = NewDatabase(Sender)
         Deliver(ReportMail(Sender, "ReportMakerReport"))
@@ -71,14 +91,23 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Pop3ReceiveReturnsEveryMail()
+    Public Sub Pop3ReceiveReturnsTitledMailsAndDeletesThem()
         NewDatabase()
-        Deliver(ReportMail(Sender, "ReportMakerReport"))
+        Deliver(ReportMail(Sender, "ReportMaker Report"))
         Deliver(ReportMail(Sender, "Other"))
-        Dim mails As String() = EMA.Pop3Mail.Receive("127.0.0.1", 110, MailUser, MailPass, False)
-        Assert.Equal(2, mails.Length)
-        Assert.Contains("Subject: ReportMakerReport", mails(0))
-        Assert.Contains("Subject: Other", mails(1))
+        Dim mails As String() = EMA.Pop3Mail.Receive("127.0.0.1", 110, MailUser, MailPass, True)
+        Assert.Single(mails)
+        Assert.Contains("Subject: ReportMaker Report", mails(0))
+        Assert.Equal({"Other"}, Mailbox())
+
+        ' A server that closes the connection fails the call.
+        Dim listener As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, System.Net.IPEndPoint).Port
+        listener.BeginAcceptTcpClient(Sub(r) listener.EndAcceptTcpClient(r).Close(), Nothing)
+        Dim receive = System.Threading.Tasks.Task.Run(Sub() EMA.Pop3Mail.Receive("127.0.0.1", port, MailUser, MailPass, False))
+        Assert.IsType(Of IOException)(Assert.Throws(Of AggregateException)(Sub() receive.Wait(5000)).InnerException)
+        listener.Stop()
     End Sub
 
     <Fact>
@@ -87,6 +116,8 @@ Public Class MailTests
         Assert.Equal("レポート", mail.fHeaderDataConv("=?UTF-8?B?" & Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("レポート")) & "?="))
         Assert.Equal("Reportレ", mail.fHeaderDataConv("=?UTF-8?Q?Report=E3=83=AC?="))
         Assert.Equal("plain", mail.fHeaderDataConv("<plain>"))
+        Assert.Equal("レ", mail.fHeaderDataConv("=?UTF-8?Q?=E3=83=AC?="))
+        Assert.Equal("レポート", mail.fHeaderDataConv("=?UTF-8?B?" & Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("レポ")) & "?= =?UTF-8?B?" & Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("ート")) & "?="))
         Assert.Equal(System.Text.Encoding.UTF8.GetBytes("aé b"), mail.fQuotedPrintable("a=C3=" & vbCrLf & "=A9 b"))
         Assert.Equal(System.Text.Encoding.UTF8.GetBytes("café"), mail.fQuotedPrintable("caf=C3=A9"))
     End Sub

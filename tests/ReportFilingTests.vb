@@ -28,9 +28,14 @@ Public Class ReportFilingTests
         Assert.EndsWith("_1.jpg", image)
         Assert.True(File.Exists(Settings.TempFileDir & "\" & image))
 
-        Assert.Equal(0, FileMail(ReportMail(Sender, "ReportMakerReport")))
+        ' An encrypted report with no recipient is decrypted and filed as well.
+        Dim encrypted As MimeKit.MimeMessage = ReportMail(Sender, "ReportMakerReport", encrypted:=True)
+        encrypted.To.Clear()
+        Assert.Equal(0, FileMail(encrypted))
         Assert.Equal(2L, Scalar(db, "SELECT COUNT(*) FROM ReportS"))
         Assert.Equal(2L, Scalar(db, "SELECT [no] FROM seqno"))
+        Assert.Equal("v226", Scalar(db, "SELECT text330 FROM ReportS WHERE [index] = 2"))
+        Assert.Equal("", Scalar(db, "SELECT sendto FROM ReportH WHERE ID = 2"))
     End Sub
 
     <Fact>
@@ -39,6 +44,18 @@ Public Class ReportFilingTests
         Assert.Equal(1, FileMail(ReportMail("stranger@example.com", "ReportMakerReport")))
         Assert.Equal(2, FileMail(ReportMail(Sender, "ReportMakerOther")))
         Assert.Equal(0L, Scalar(db, "SELECT COUNT(*) FROM ReportH"))
+    End Sub
+
+    <Fact>
+    Public Sub ArrayParameterIsJoinedWhenSetAgain()
+        Dim db As String = NewDatabase()
+        Using base As New EMA.DataBase(Settings.ConnectionString)
+            base.psDBOpen()
+            base.psSetParameter("@kana", System.Data.OleDb.OleDbType.VarWChar, {"a", "b"})
+            base.psSetParameter("@kana", System.Data.OleDb.OleDbType.VarWChar, {"c", "d"})
+            base.pfExecuteNonQuery("INSERT INTO address (kana, mailaddress, delflg) VALUES (@kana, 'x', 0)")
+        End Using
+        Assert.Equal("c,d", Scalar(db, "SELECT kana FROM address"))
     End Sub
 
     <Fact>

@@ -57,12 +57,21 @@ Friend Module TestHelpers
 
     ''' <summary>
     ''' A report mail: the 230 fields "v0" to "v229" as a quoted CSV in Base64, a signature
-    ''' picture, and a plain (not encrypted) body.
+    ''' picture, and a plain body; encrypted, the CSV is AES-CBC with EMA's key, in hex, and the
+    ''' body carries the IV's hex in Base64.
     ''' </summary>
-    Public Function ReportMail(ByVal from As String, ByVal subject As String) As MimeMessage
-        Dim csv As String = """" & String.Join(""",""", Enumerable.Range(0, 230).Select(Function(i) "v" & i)) & """"
+    Public Function ReportMail(ByVal from As String, ByVal subject As String, Optional ByVal encrypted As Boolean = False) As MimeMessage
+        Dim csv As Byte() = System.Text.Encoding.UTF8.GetBytes("""" & String.Join(""",""", Enumerable.Range(0, 230).Select(Function(i) "v" & i)) & """")
         Dim builder As New BodyBuilder With {.TextBody = "report:0"}
-        builder.Attachments.Add("ReportMakerBody.txt", System.Text.Encoding.UTF8.GetBytes(Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(csv))))
+        If encrypted Then
+            Using aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create()
+                aes.Key = New Byte(15) {}
+                Dim hex = Function(bytes As Byte()) System.Text.Encoding.ASCII.GetBytes(BitConverter.ToString(bytes).Replace("-", ""))
+                csv = hex(aes.CreateEncryptor().TransformFinalBlock(csv, 0, csv.Length))
+                builder.TextBody = "report:1," & Convert.ToBase64String(hex(aes.IV))
+            End Using
+        End If
+        builder.Attachments.Add("ReportMakerBody.txt", System.Text.Encoding.UTF8.GetBytes(Convert.ToBase64String(csv)))
         builder.Attachments.Add("ReportMakerSign.jpg", New Byte() {&HFF, &HD8, &HFF, &HD9})
         Dim message As New MimeMessage()
         message.From.Add(MailboxAddress.Parse(from))

@@ -72,7 +72,7 @@ Public Class Cryptogram
         Dim bytKey(CInt(bytText.Length / 2) - 1) As Byte
 
         For i = 0 To bytKey.Length - 1
-            bytKey(i) = Convert.ToByte(bytText(i).ToString(), 16)
+            bytKey(i) = Convert.ToByte(System.Text.Encoding.ASCII.GetString(bytText, i * 2, 2), 16)
         Next
 
         Return bytKey

@@ -191,7 +191,7 @@ Public Class DataBase
                     prm = Nothing
                 End Try
             Else
-                cm.Parameters(strName).Value = strData
+                cm.Parameters(strName).Value = Join(strData, ",")
             End If
         Catch ex As Exception
             Throw

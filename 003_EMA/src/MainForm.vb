@@ -481,8 +481,11 @@ Partial Public Class MainForm
             'メール件数分スクロール
             intMaxCnt = Split(ret(0).ToString, " ")(0)
             For intLoop = 1 To intMaxCnt Step 100
+                'this pass takes up to 100 mails; deleted mails leave the rest numbered from 1
+                Dim intCnt As Integer = Math.Min(100, intMaxCnt - intLoop + 1)
+                Dim intFirst As Integer = IIf(Me.chkMailDel.Checked, 1, intLoop)
                 'メールデータの取り込み
-                ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "SAVE 1-" & IIf(intMaxCnt > 100, 100, intMaxCnt), strFolderPath)
+                ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "SAVE " & intFirst & "-" & (intFirst + intCnt - 1), strFolderPath)
                 For Each strFile In ret '100件分スクロール
                     'Eメール項目情報の格納
                     intRet = fItemSave(strFile)
@@ -515,7 +518,7 @@ Partial Public Class MainForm
                 Next
                 'メールデータの削除
                 If Me.chkMailDel.Checked = True Then
-                    ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "DELE 1-" & intMaxCnt, strFolderPath)
+                    ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "DELE 1-" & intCnt, strFolderPath)
                 End If
             Next
 
@@ -555,7 +558,7 @@ Partial Public Class MainForm
             ret = http.ReadMail(strFile, , strTempPath)
 
             For Each strLine In ret
-                strRet = strLine.ToUpper
+                strRet = strLine.ToUpper.PadRight("Subject:".Length)
                 Select Case True
                     Case strRet.Substring(0, "Subject:".Length) = "Subject:".ToUpper
                         'タイトル取得
@@ -564,7 +567,7 @@ Partial Public Class MainForm
                             Continue For
                         Else
                             '件名がおかしい　キャンセル
-                            Return 1
+                            Return 2
                         End If
                     Case strRet.Substring(0, "Date:".Length) = "Date:".ToUpper
                         '発信日時
@@ -632,6 +635,7 @@ Partial Public Class MainForm
                             strTemp = System.Text.Encoding.UTF8.GetString(data)
                         Else
                             strCode = System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(strBody(1)))
+                            strTemp = cont.Decrypt(data, System.Text.Encoding.UTF8.GetBytes(strCode))
                         End If
                         arlTelegram.AddRange(Split(strTemp.Substring(1, strTemp.Length - 2), """,""", , CompareMethod.Binary))
                     Case CS_PICTURE_FILE.ToUpper

@@ -50,9 +50,8 @@ Public Class Pop3Mail
             For i As Integer = 1 To num
                 SendData(stream, "RETR " + i.ToString() + ControlChars.CrLf)
                 retMsg = ReceiveData(stream, True)
-
-                '' Store received data to array
-                result(i - 1) = retMsg.Substring(retMsg.IndexOf(ControlChars.CrLf) + 2)
+                recvArea.Clear()
+                strSbj = String.Empty
 
                 Dim strMailData As ArrayList = New ArrayList(Split(retMsg, ControlChars.CrLf))
                 Dim j As Integer
@@ -64,7 +63,7 @@ Public Class Pop3Mail
                 Next
                 Dim k As Integer
                 For k = 0 To recvArea.Count - 1
-                    HeaderTag = recvArea(k).Split(":")
+                    HeaderTag = recvArea(k).Split(New Char() {":"c}, 2)
                     Select Case HeaderTag(0).ToUpper
                         Case ("Subject").ToUpper
                             Dim objMail As New Pop3Mail
@@ -87,7 +86,15 @@ Public Class Pop3Mail
                     Continue For
 
                 End Try
+
+                '' Store received data to array
+                result(i - 1) = retMsg.Substring(retMsg.IndexOf(ControlChars.CrLf) + 2)
+                If deleteMails Then
+                    SendData(stream, "DELE " + i.ToString() + ControlChars.CrLf)
+                    retMsg = ReceiveData(stream)
+                End If
             Next
+            result = Array.FindAll(result, Function(m) m IsNot Nothing)
 
             'QUIT
             SendData(stream, "QUIT" + ControlChars.CrLf)
@@ -120,6 +127,9 @@ Public Class Pop3Mail
         While True
 
             size = stream.Read(buf, 0, buf.Length)
+            If size = 0 Then
+                Throw New IOException("Connection closed by the server")
+            End If
             ms.Write(buf, 0, size)
             result = enc.GetString(ms.ToArray())
             If Not stream.DataAvailable Then
@@ -196,8 +206,8 @@ Public Class Pop3Mail
             lstParts = New ArrayList
             strBuff = strTerget
 
-            strTmp = Replace(strBuff, "<", "") '<>を廃除する
-            strTerget = Replace(strTmp, ">", "")
+            strTmp = strBuff.Replace("<", "") '<>を廃除する
+            strTerget = strTmp.Replace(">", "")
 
             Dim p As Integer = strTerget.IndexOf(TOKEN1)
             If p < 0 Then
@@ -208,10 +218,11 @@ Public Class Pop3Mail
 
             strTerget = strTerget.Substring(p + 2)
 
-            p = strTerget.IndexOf(TOKEN2)
+            'the end marker is looked for after "charset?encoding?"
+            p = strTerget.IndexOf(TOKEN2, strTerget.IndexOf("?", strTerget.IndexOf("?") + 1) + 1)
             lstParts.Add(strTerget.Substring(0, p))
 
-            lstParts.Add(strTerget.Substring(p + 2))
+            lstParts.Add(fHeaderDataConv(strTerget.Substring(p + 2)))
 
             'エンコーディングがBならBase64デコード
             Dim SubDatas As String() = lstParts(1).Split("?")
@@ -222,7 +233,7 @@ Public Class Pop3Mail
                     bodyBytes = Convert.FromBase64String(lstParts(1).Substring(SubDatas(0).Length + SubDatas(1).Length + 2))
 
                 Case "Q"
-                    bodyBytes = fQuotedPrintable(lstParts(1).Substring(SubDatas(0).Length + SubDatas(1).Length + 2))
+                    bodyBytes = fQuotedPrintable(lstParts(1).Substring(SubDatas(0).Length + SubDatas(1).Length + 2).Replace("_", " "))
                 Case Else
                     bodyBytes = Encoding.Unicode.GetBytes(lstParts(1).Substring(SubDatas(0).Length + SubDatas(1).Length + 2))
             End Select
@@ -251,7 +262,7 @@ Public Class Pop3Mail
         Dim s() As String
 
         'ソフト改行を削除して"="で分割
-        s = strTerget.Replace("=" + vbCrLf, "").Replace("=" + vbCr, "").Replace("=" + vbLf, "").Split("="c)
+        s = strTerget.Replace("+", "%2B").Replace("=" + vbCrLf, "").Replace("=" + vbCr, "").Replace("=" + vbLf, "").Split("="c)
 
         '最初の文字列はそのまま連結
         sb.Append(s(0))

@@ -85,8 +85,7 @@ Public Class Basp21Class
             lines.Add("File: " & path)
         Next
         intResult = 0
-        ' The caller reads the first eight characters of every line.
-        Return lines.ConvertAll(Function(line) line.PadRight(8)).ToArray()
+        Return lines.ToArray()
     End Function
 
     Public ReadOnly Property Result As Integer Implements Basp21.Result

@@ -162,8 +162,7 @@ Public Class ControlTests
         Dim picker As New DateTimePickerEx With {.Value = #12/1/2026#}
         Using form As Form = Host(picker, New TextBox())
             Dim before As Color = picker.BackColor
-            ' The picker's final Handled is its ReadOnly flag, so Enter moves on unhandled.
-            Assert.False(EnterMovesOn(picker, form.Controls(1)))
+            Assert.True(EnterMovesOn(picker, form.Controls(1)))
             picker.Value = #12/2/2026#
             Assert.True(picker.OldNewDataCheck())
             Assert.Equal(Color.Red, picker.BackColor)

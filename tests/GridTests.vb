@@ -37,6 +37,7 @@ Public Class GridTests
             grid.BeginEdit(True)
             Assert.False(Validating(grid, 0, 0, "three"))
             Assert.True(Validating(grid, 0, 0, "two"))
+            Assert.Equal("2", grid(0, 0).Value)
             grid.CancelEdit()
             grid.EndEdit()
             combo.AutoAddItem = True
@@ -54,6 +55,9 @@ Public Class GridTests
             combo.SetColumn = "price"
             Dim editor As New DataGridViewComboBoxEditingControl With {.DataSource = set2.Tables(0), .ValueMember = "CODE"}
             form.Controls.Add(editor)
+            editor.SelectedIndex = -1
+            CallPrivate(grid, "DataGridViewComboBox_DropDownClosed", editor, EventArgs.Empty)
+            Assert.Null(grid(2, 0).Value)
             editor.SelectedIndex = 1
             CallPrivate(grid, "DataGridViewComboBox_DropDownClosed", editor, EventArgs.Empty)
             Assert.Equal("200", grid(2, 0).Value)
@@ -70,6 +74,8 @@ Public Class GridTests
             Assert.Equal("20261399", grid.EditingControl.Text)
             grid.CancelEdit()
             grid.EndEdit()
+            ' Leaving such a cell without editing keeps it.
+            Assert.True(Validating(grid, 1, 0, "20261215"))
 
             ' A data error with an exception is shown and selects the editor's text; one without
             ' reaches DataError handlers.
@@ -139,6 +145,11 @@ Public Class GridTests
             Assert.False(Dark(picture, New Rectangle(5, 3, 30, 14)))
             Assert.True(Dark(picture, New Rectangle(2, 22, 15, 16)))
             Assert.True(Dark(picture, New Rectangle(122, 10, 15, 20)))
+
+            ' A group that starts past the captions set so far paints without one.
+            grid.FullHedTxt = Nothing
+            grid.JoinCell = New List(Of Integer) From {1, 2, 0}
+            grid.DrawToBitmap(picture, New Rectangle(0, 0, 300, 100))
         End Using
     End Sub
 
@@ -148,6 +159,13 @@ Public Class GridTests
         Dim e As New KeyPressEventArgs(key)
         CallPrivate(editor, "OnKeyPress", e)
         Return Not e.Handled
+    End Function
+
+    Private Shared Function Leaves(ByVal editor As TextBox, ByVal text As String) As Boolean
+        editor.Text = text
+        Dim e As New System.ComponentModel.CancelEventArgs()
+        CallPrivate(editor, "OnValidating", e)
+        Return Not e.Cancel
     End Function
 
     <Fact>
@@ -167,17 +185,17 @@ Public Class GridTests
                           Accepts(number, "12.3", "4"c), Accepts(number, "12.34", "5"c), Accepts(number, "999", "9"c), Accepts(number, "1", ChrW(8))})
             numbers.Minimum = -10
             Assert.Equal({True, False}, {Accepts(number, "5", "-"c, 0), Accepts(number, "-9", "9"c)})
+            ' Digits short of Minimum may be typed on the way, but such a number cannot be left.
+            numbers.Minimum = 50
+            numbers.Maximum = 100
+            Assert.Equal({True, True, False}, {Accepts(number, "1", "0"c), Accepts(number, "10", "0"c), Accepts(number, "100", "0"c)})
+            Assert.Equal({False, True, False}, {Leaves(number, "10"), Leaves(number, "100"), Leaves(number, "101")})
+            numbers.Minimum = -10
             Assert.Equal(-10D, CType(numbers.Clone(), DataGridViewTextBoxColumnNumber).Minimum)
 
             Dim day As New DataGridViewTextBoxEditingControlDate()
             Assert.Equal({True, False, False}, {Accepts(day, "2026/12", "/"c), Accepts(day, "2026/12/1", "/"c), Accepts(day, "2026", "a"c)})
-            Dim check = Function(text As String) As Boolean
-                            day.Text = text
-                            Dim e As New System.ComponentModel.CancelEventArgs()
-                            CallPrivate(day, "OnValidating", e)
-                            Return Not e.Cancel
-                        End Function
-            Assert.Equal({True, False, False}, {check("2026/12/01"), check("2026/13/01"), check("")})
+            Assert.Equal({True, False, False}, {Leaves(day, "2026/12/01"), Leaves(day, "2026/13/01"), Leaves(day, "")})
         End Using
     End Sub
 
@@ -202,6 +220,7 @@ Public Class GridTests
         Dim grid As New DataGridViewEx With {.RowHeadersVisible = False, .Size = New Size(300, 100)}
         grid.Columns.AddRange(custom, separator)
         grid.Rows.Add(Nothing, "2")
+        grid.Rows.Add(Nothing, DBNull.Value)
         Using form As New Form(), picture As New Bitmap(300, 100), g As Graphics = Graphics.FromImage(picture)
             form.Controls.Add(grid)
             form.Show()
@@ -212,6 +231,7 @@ Public Class GridTests
             ' A separator cell looks up its second value and paints it right of a brown line.
             Dim cell As DataGridViewComboBoxCellSeparator = CType(grid(1, 0), DataGridViewComboBoxCellSeparator)
             Assert.Equal("two", cell.Value2)
+            Assert.Equal("", CType(grid(1, 1), DataGridViewComboBoxCellSeparator).Value2)
             grid.DrawToBitmap(picture, New Rectangle(0, 0, 300, 100))
             Dim bounds As Rectangle = grid.GetCellDisplayRectangle(1, 0, False)
             Dim lineX As Integer = bounds.Left + 6 + CInt(Math.Floor(grid.CreateGraphics().MeasureString("XX", grid.Font).Width))
@@ -227,6 +247,9 @@ Public Class GridTests
             CallPrivate(editor, "OnDrawItem", New DrawItemEventArgs(g, editor.Font, New Rectangle(0, 0, 120, 20), 0, DrawItemState.None))
             Assert.Equal(Color.Brown.ToArgb(), picture.GetPixel(lineX - bounds.Left, 10).ToArgb())
             Assert.True(Dark(picture, New Rectangle(lineX - bounds.Left + 3, 0, 30, 18)))
+            CType(editor, ComboBox).SelectedIndex = -1
+            CallPrivate(editor, "OnDropDownClosed", EventArgs.Empty)
+            Assert.Equal("", cell.Value2)
             CType(editor, ComboBox).SelectedIndex = 0
             CallPrivate(editor, "OnDropDownClosed", EventArgs.Empty)
             Assert.Equal("one", cell.Value2)

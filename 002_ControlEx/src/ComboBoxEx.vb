@@ -163,7 +163,7 @@ Public Class ComboBoxEx
         Dim strRetTemp As String = String.Empty
 
         '水平線位置と１と２の文字の開始位置計算
-        ContentSize = Me.CreateGraphics().MeasureString(New String("X"c, Me.intTwoItemToOneLength), Me.Font)
+        ContentSize = e.Graphics.MeasureString(New String("X"c, Me.intTwoItemToOneLength), Me.Font)
         ' The divider x is the left margin of 6 plus the measured width of TwoItemToOneLength "X"
         ' characters in the control font. For example, if ten "X" measure 80 units, the divider is
         ' at 86 and the second column starts at 89.
@@ -1453,7 +1453,7 @@ Public Class ComboBoxEx
             ' read-only mode, and the base control stays enabled.
             Me.bolEnabled = Value
             Me.ReadOnly = Not Value
-            MyBase.BackColor = Me.objReadOnlyBackColor
+            If Not Value Then MyBase.BackColor = Me.objReadOnlyBackColor
         End Set
     End Property
 

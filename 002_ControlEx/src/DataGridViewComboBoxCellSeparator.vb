@@ -27,10 +27,10 @@ Public Class DataGridViewComboBoxCellSeparator
                     Dim ary As String() = DisplayMember.Split(".")
                     ' Single quotes are doubled so a code containing an apostrophe does not
                     ' break the filter expression.
-                    dr = CType(DataSource, DataSet).Tables(ary(0)).Select("CODE = '" & Replace(CStr(Value), "'", "''") & "'")
+                    dr = CType(DataSource, DataSet).Tables(ary(0)).Select("CODE = '" & Replace(Convert.ToString(Value), "'", "''") & "'")
                 Else
                     'DataTable
-                    dr = CType(DataSource, DataTable).Select("CODE = '" & Replace(CStr(Me.Value), "'", "''") & "'")
+                    dr = CType(DataSource, DataTable).Select("CODE = '" & Replace(Convert.ToString(Me.Value), "'", "''") & "'")
                 End If
 
                 If IsNothing(dr) = False AndAlso dr.Length > 0 Then

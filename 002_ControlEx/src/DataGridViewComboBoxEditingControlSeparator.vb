@@ -16,7 +16,7 @@ Public Class DataGridViewComboBoxEditingControlSeparator
 
         ' Divider x = 6 + width of TwoItemToOneLength "X"s. For example, if ten X's measure 70
         ' px, the divider sits at 76 and the second text starts at 79.
-        Dim separatorX As Single = 6F + Me.CreateGraphics.MeasureString(New String("X"c, Me.TwoItemToOneLength), Me.Font).Width
+        Dim separatorX As Single = 6F + e.Graphics.MeasureString(New String("X"c, Me.TwoItemToOneLength), Me.Font).Width
 
         Dim backBrush As Brush
 
@@ -84,13 +84,13 @@ Public Class DataGridViewComboBoxEditingControlSeparator
     Protected Overrides Sub OnDropDownClosed(ByVal e As System.EventArgs)
 
         Dim strText As String = String.Empty
-        If Me.DisplayMember2 <> String.Empty Then
+        If Me.DisplayMember2 <> String.Empty AndAlso Me.SelectedIndex >= 0 Then
 
             If TypeOf Me.DataSource Is DataSet Then
                 'DataSet
                 Dim ary As String() = Me.DisplayMember2.Split(".")
                 ' Stores the chosen row's second member into the cell as Value2 when the list
-                ' closes. It stays empty when DisplayMember2 is blank.
+                ' closes. It stays empty when DisplayMember2 is blank or no item is chosen.
                 strText = CType(Me.DataSource, DataSet).Tables(ary(0)).Rows(Me.SelectedIndex)(ary(1)).ToString
             Else
                 'DataTable

@@ -64,12 +64,12 @@ Partial Public Class DataGridViewEx
                     ' The filter reads "<column> = '<value>'". The column is the part of
                     ' ValueMember after the first dot, and single quotes in the value are doubled.
                     ' For ValueMember "Items.Code" and a selected value ab'c it becomes Code =
-                    ' 'ab''c'. Select must return at least one row, because (0) on an empty result
-                    ' throws IndexOutOfRangeException.
-                    Dim row As DataRow = dt.Select(.ValueMember.Split(".")(1) & " = '" & Replace(CStr(CType(sender, DataGridViewComboBoxEditingControl).SelectedValue), "'", "''") & "'")(0)
+                    ' 'ab''c'. When no row matches, as when the list closes with nothing chosen, the
+                    ' SetColumn cell is left as it is.
+                    Dim rows As DataRow() = dt.Select(.ValueMember.Split(".")(1) & " = '" & Replace(CStr(CType(sender, DataGridViewComboBoxEditingControl).SelectedValue), "'", "''") & "'")
                     ' ValueMember2 also takes the form "Table.Column", and only its column part is
                     ' read, from the row found above.
-                    cellSeparator.Value = row.Item(.ValueMember2.Split(".")(1))
+                    If rows.Length > 0 Then cellSeparator.Value = rows(0).Item(.ValueMember2.Split(".")(1))
 
                 End If
             End If
@@ -126,7 +126,7 @@ Partial Public Class DataGridViewEx
             ' grid's own validation.
             If TypeOf Me.CurrentCell.OwningColumn Is CustomComboBoxColumn Then
                 ' Blank or space-only text skips the lookup. Text that is found or added is
-                ' afterwards written into the cell as typed.
+                ' afterwards written into the cell as the item's value member.
                 If e.FormattedValue.ToString.Trim <> String.Empty Then
                     Dim newRow As DataRow = Nothing
                     Dim dt As DataTable
@@ -191,7 +191,7 @@ Partial Public Class DataGridViewEx
                     End If
 
                     '登録した項目を設定する
-                    Me.Item(e.ColumnIndex, e.RowIndex).Value = e.FormattedValue
+                    Me.Item(e.ColumnIndex, e.RowIndex).Value = If(tmpRow.Length > 0, tmpRow(0), newRow).Item(valMember)
                 End If
             End If
         End If
@@ -208,8 +208,9 @@ Partial Public Class DataGridViewEx
                 Dim dtmTmp As DateTime = DateTime.MinValue
                 ' DateTime.TryParse uses the current culture. The editor text is replaced only
                 ' when the slashed form is a valid date, so 12345678 stays as typed. Any other
-                ' text, including shorter numbers, is left for the grid to parse.
-                If DateTime.TryParse(Format1, dtmTmp) Then
+                ' text, including shorter numbers, is left for the grid to parse, and so is a cell
+                ' left without editing, which has no editing control.
+                If DateTime.TryParse(Format1, dtmTmp) AndAlso Me.EditingControl IsNot Nothing Then
                     ' e.FormattedValue is read-only, so the new text goes into the editing
                     ' control. The grid takes the value from that control when it commits.
                     Me.EditingControl.Text = CType(e.FormattedValue, Integer).ToString("0000/00/00")
@@ -282,7 +283,7 @@ Partial Public Class DataGridViewEx
                 ' Font, not the cell style font, so a cell style with another font does not move
                 ' the line. A length of zero puts the line at left + 6, and a negative length
                 ' makes New String throw.
-                lineX += Me.CreateGraphics.MeasureString(New String("X", CType(.TwoItemToOneLength, Integer)), Me.Font).Width
+                lineX += e.Graphics.MeasureString(New String("X", CType(.TwoItemToOneLength, Integer)), Me.Font).Width
 
                 ' The separator line is drawn in every such cell, empty or not. It runs from 1
                 ' pixel below the top to 3 pixels above the bottom.
@@ -296,7 +297,7 @@ Partial Public Class DataGridViewEx
                     ' an "X" 14 high gives 44.
                     paddingY = e.CellBounds.Top + CType((e.CellBounds.Height / 2), Single)
 
-                    paddingY -= (Me.CreateGraphics.MeasureString(New String("X", CType(1, Integer)), Me.Font).Height / 2)
+                    paddingY -= (e.Graphics.MeasureString(New String("X", CType(1, Integer)), Me.Font).Height / 2)
 
                     '背景を塗りつぶし、DisplayMember2を描画する
                     e.Graphics.DrawString(CType(Me.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewComboBoxCellSeparator).Value2.ToString, e.CellStyle.Font, fBrush, lineX + 3, paddingY)

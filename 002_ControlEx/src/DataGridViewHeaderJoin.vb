@@ -92,15 +92,14 @@ Public Class DataGridViewHeaderJoin
         Set(ByVal Value As List(Of Integer))
             ' Nothing is not accepted, because the rebuild and OnCellPainting read Count.
             pDokCell = Value
-            ' The rebuild comes before sizing the text array, since the size is taken from the
-            ' group count.
+            ' The group tables are rebuilt first; the text array is then sized to the span list.
             sMakeDokCellInfo(Value, pDokCellInfo)
 
-            ' The text array only grows, to at least one slot per group, and ReDim Preserve keeps
-            ' texts already set. HeaderJoin reads it at each group's first column index, so those
-            ' indices must also be in range.
-            If pHedTXT Is Nothing OrElse pHedTXT.Length < pDokCellInfo.Count Then
-                ReDim Preserve pHedTXT(pDokCellInfo.Count - 1)
+            ' The text array only grows, to at least one slot per column of the span list, and
+            ' ReDim Preserve keeps texts already set. HeaderJoin reads it at each group's first
+            ' column index, so those indices are in range.
+            If pHedTXT Is Nothing OrElse pHedTXT.Length < Value.Count Then
+                ReDim Preserve pHedTXT(Value.Count - 1)
             End If
         End Set
     End Property
@@ -149,7 +148,7 @@ Public Class DataGridViewHeaderJoin
         If Me.RowCount > 0 AndAlso CurrentColumn.ValueMember2.Trim() <> String.Empty _
             AndAlso CurrentColumn.SetColumn.Trim() <> String.Empty Then
 
-            Dim SrcRow As DataRow
+            Dim SrcRows() As DataRow
             Dim SrcTable As DataTable
             Dim DestCell As DataGridViewCell
 
@@ -157,11 +156,11 @@ Public Class DataGridViewHeaderJoin
 
             SrcTable = DirectCast(CurrentColumn.DataSource, DataSet).Tables(0)
             ' Single quotes in the selected value are doubled for the filter syntax. When no row
-            ' matches, indexing the empty result with (0) throws.
-            SrcRow = SrcTable.Select(CurrentColumn.ValueMember.Split(CChar(".")) _
+            ' matches, as when the list closes with nothing chosen, the cell is left as it is.
+            SrcRows = SrcTable.Select(CurrentColumn.ValueMember.Split(CChar(".")) _
                 (1) & " = '" _
-                & Replace(CStr(DirectCast(sender, DataGridViewComboBoxEditingControl).SelectedValue), "'", "''") & "'")(0)
-            DestCell.Value = SrcRow.Item(CurrentColumn.ValueMember2.Split(CChar(".")) _
+                & Replace(CStr(DirectCast(sender, DataGridViewComboBoxEditingControl).SelectedValue), "'", "''") & "'")
+            If SrcRows.Length > 0 Then DestCell.Value = SrcRows(0).Item(CurrentColumn.ValueMember2.Split(CChar(".")) _
                 (1))
         End If
 
@@ -267,8 +266,9 @@ Public Class DataGridViewHeaderJoin
 
             ' Single quotes are doubled for the DataTable filter syntax, so typed text it's
             ' becomes 'it''s'. Matching is done on the display column.
-            If SourceTbl.Select(DisplayText & " = '" & Replace(e.FormattedValue.ToString(), "'", "''") _
-                    & "'").Length <= 0 Then
+            Dim FoundRows() As DataRow = SourceTbl.Select(DisplayText & " = '" & Replace(e.FormattedValue.ToString(), "'", "''") _
+                    & "'")
+            If FoundRows.Length <= 0 Then
 
                 If bolAutoAddItem = False Then
                     'アイテムにない値をエントリーしたときキャンセル
@@ -288,8 +288,8 @@ Public Class DataGridViewHeaderJoin
                 End If
 
             End If
-            ' The cell takes the typed text as its value, whether the entry was found or added.
-            Me(e.ColumnIndex, e.RowIndex).Value = e.FormattedValue
+            ' The cell takes the value member of the entry, whether it was found or added.
+            Me(e.ColumnIndex, e.RowIndex).Value = If(FoundRows.Length > 0, FoundRows(0), NewDataRow)(SelectedValue)
             CurrentColumn = Nothing
         End If
         If TypeOf Me.Columns(e.ColumnIndex) Is DataGridViewTextBoxColumnDate Then
@@ -303,8 +303,8 @@ Public Class DataGridViewHeaderJoin
                 Dim daValue As DateTime = DateTime.MinValue
                 ' DateTime.TryParse uses the current culture. An invalid month or day fails and
                 ' leaves the text as typed. Only the editing control's text is replaced, and
-                ' e.FormattedValue keeps the digits.
-                If DateTime.TryParse(strDate, daValue) Then
+                ' e.FormattedValue keeps the digits; a cell left without editing keeps them too.
+                If DateTime.TryParse(strDate, daValue) AndAlso EditingControl IsNot Nothing Then
                     '日付として認識された場合
                     EditingControl.Text = CInt(e.FormattedValue).ToString("0000/00/00")
                 End If
@@ -363,7 +363,7 @@ Public Class DataGridViewHeaderJoin
             ' The divider sits 6 pixels in from the cell's left edge plus the width of
             ' TwoItemToOneLength X characters in the grid font. With 4 X's measuring 30 pixels and
             ' a cell left of 100, line_x is 136.
-            Dim test As SizeF = Me.CreateGraphics.MeasureString(New String("X"c, [cType].TwoItemToOneLength), Me.Font)
+            Dim test As SizeF = e.Graphics.MeasureString(New String("X"c, [cType].TwoItemToOneLength), Me.Font)
             Dim line_x As Single = start_x + test.Width
             e.Graphics.DrawLine(Pens.Brown, line_x, e.CellBounds.Top + 1, line_x, e.CellBounds.Bottom - 3)
 
@@ -376,7 +376,7 @@ Public Class DataGridViewHeaderJoin
                     ' that centres one line of text. A cell top of 40, height of 22 and text
                     ' height of 15 give 51 - 7.5 = 43.5.
                     Dim strposY As Single = e.CellBounds.Top + e.CellBounds.Height / 2
-                    test = Me.CreateGraphics.MeasureString(New String("X"c, 1), Me.Font)
+                    test = e.Graphics.MeasureString(New String("X"c, 1), Me.Font)
                     Dim strposX As Single = strposY - test.Height / 2
                     e.Graphics.DrawString(CType(Me.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewComboBoxCellSeparator).Value2.ToString, e.CellStyle.Font, _
                                          textBrush, line_x + 3, strposX)
@@ -1129,7 +1129,7 @@ Public Class DataGridViewHeaderJoin
                         .DrawLine(Pens.White, e.CellBounds.Left, halfsize + 1, e.CellBounds.Left, e.CellBounds.Bottom)
 
                         '結合セルの左詰め位置の算出
-                        str_X = x + (pDokCellInfo.Item(column)(1) - CInt(Me.CreateGraphics.MeasureString(pHedTXT(pDokCellInfo.Item(column)(0)), e.CellStyle.Font).Width)) / 2
+                        str_X = x + (pDokCellInfo.Item(column)(1) - CInt(.MeasureString(pHedTXT(pDokCellInfo.Item(column)(0)), e.CellStyle.Font).Width)) / 2
                         ' The caption is the FullHedTxt entry at the group's first column index,
                         ' centred over the whole group width. A width of 180 and a caption 40
                         ' pixels wide give an offset of 70 from x, and the halved Double is
@@ -1174,8 +1174,10 @@ Public Class DataGridViewHeaderJoin
                     ' With visual styles, a vertical gradient from the control colour to
                     ' BorderColor is laid along the bottom.
                     If EnableHeadersVisualStyles = False Then
-                        .DrawLine(New Pen(BackColor), 0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2)
-                        .DrawLine(New Pen(BackColor), 0, e.CellBounds.Bottom - 2, Me.Width, e.CellBounds.Bottom - 2)
+                        Using BackLine As New Pen(BackColor)
+                            .DrawLine(BackLine, 0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2)
+                            .DrawLine(BackLine, 0, e.CellBounds.Bottom - 2, Me.Width, e.CellBounds.Bottom - 2)
+                        End Using
                     Else
                         .FillRectangle(BackColor, New Rectangle(0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2))
                         'グラデーションカスタム

@@ -78,7 +78,10 @@ Public Class DataGridViewTextBoxEditingControlNumber
                 val = CType(strBefVal, Decimal)
 
 
-                If Maximum < val OrElse Minimum > val Then
+                ' A key is refused only past the bound that more digits cannot bring back: Maximum
+                ' for a value of zero or more, Minimum for a negative one. So 1 and then 10 may be
+                ' typed on the way to 100 when Minimum is 50; OnValidating checks the whole range.
+                If (val >= 0 AndAlso Maximum < val) OrElse (val < 0 AndAlso Minimum > val) Then
                     MyEvent.Handled = True
                     Exit Sub
                 End If
@@ -129,6 +132,18 @@ Public Class DataGridViewTextBoxEditingControlNumber
 
 
         MyBase.OnKeyPress(MyEvent)
+    End Sub
+
+    Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
+
+        ' A number outside Minimum to Maximum cannot be left; an empty text can.
+        Dim val As Decimal
+        If Decimal.TryParse(Me.Text, val) AndAlso (Maximum < val OrElse Minimum > val) Then
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        MyBase.OnValidating(e)
     End Sub
 
 End Class

@@ -80,10 +80,9 @@ Public Sub New(ByVal container As System.ComponentModel.IContainer)
             End If
         End If
 
-        ' This replaces any value set above, so the final Handled is always the ReadOnly flag.
         ' While ReadOnly is True every key, Enter included, is marked handled before the base
-        ' runs.
-        e.Handled = bolReadOnly
+        ' runs; an Enter that moved on stays handled.
+        e.Handled = e.Handled OrElse bolReadOnly
         '親クラスのOnKeyDownイベントを呼ぶ
         MyBase.OnKeyDown(e)
 

@@ -101,6 +101,8 @@ Public Sub New(ByVal container As System.ComponentModel.IContainer)
     Public WriteOnly Property Cooperation() As Control
         Set(ByVal value As Control)
             cntCooperation = value
+            intParentTop = 0
+            intParentLeft = 0
             ' Parenting to the outermost container lets the calendar overlap sibling panels; the
             ' same call fills in the offsets used when the control is created.
             Me.Parent = fGetTopParent(cntCooperation, intParentTop, intParentLeft)

@@ -108,6 +108,10 @@ Public Class TabControlEx
         'OnDrawItem イベントを発生させる
         MyBase.OnDrawItem(e)
 
+        wBrushText.Dispose()
+        wBrushFill.Dispose()
+        wStringFormat.Dispose()
+
     End Sub
 #End Region
 

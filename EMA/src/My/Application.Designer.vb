@@ -28,7 +28,7 @@ Namespace My
     End Class
 
     ''' <summary>
-    ''' My.Settings for EMA: the settings class is 001_My's Global.My.MySettings.
+    ''' My.Settings for EMA: the settings class Global.My.MySettings is built by My/src/App.vbproj.
     ''' </summary>
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
     Friend Module MySettingsProperty

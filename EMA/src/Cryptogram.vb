@@ -26,25 +26,25 @@ Public Class Cryptogram
     ''' 復号処理です
     ''' </summary>
     ''' <param name="bytText">入力値のbinary値</param>
-    ''' <param name="strIV"></param>
+    ''' <param name="bytIV"></param>
     ''' <returns>処理結果の暗号処理画面へ返却</returns>
     ''' <remarks></remarks>
-    Public Function Decrypt(ByVal bytText() As Byte, ByVal strIV() As Byte) As String
+    Public Function Decrypt(ByVal bytText() As Byte, ByVal bytIV() As Byte) As String
 
         Dim sAes As New System.Security.Cryptography.AesCryptoServiceProvider
 
         Dim bytData() As Byte
 
-        Dim bytKey() As Byte
+        Dim bytIVData() As Byte
 
         bytData = Me.hex2bin(bytText)
-        bytKey = Me.hex2bin(strIV)
+        bytIVData = Me.hex2bin(bytIV)
 
         sAes.BlockSize = 128
         sAes.KeySize = 128
 
         sAes.Key = bytSeed
-        sAes.IV = bytKey
+        sAes.IV = bytIVData
 
         sAes.Mode = System.Security.Cryptography.CipherMode.CBC
         sAes.Padding = System.Security.Cryptography.PaddingMode.PKCS7
@@ -69,13 +69,13 @@ Public Class Cryptogram
     Public Function hex2bin(ByVal bytText() As Byte) As Byte()
 
         Dim i As Integer
-        Dim bytKey(CInt(bytText.Length / 2) - 1) As Byte
+        Dim bytBin(CInt(bytText.Length / 2) - 1) As Byte
 
-        For i = 0 To bytKey.Length - 1
-            bytKey(i) = Convert.ToByte(System.Text.Encoding.ASCII.GetString(bytText, i * 2, 2), 16)
+        For i = 0 To bytBin.Length - 1
+            bytBin(i) = Convert.ToByte(System.Text.Encoding.ASCII.GetString(bytText, i * 2, 2), 16)
         Next
 
-        Return bytKey
+        Return bytBin
 
     End Function
 

@@ -314,7 +314,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' MainForm_Load
     ''' </summary>
-    Private Sub SendMail_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.lblMsg.Text = String.Empty
         If My.Settings.AutoCheckFlg = 1 Then
             Me.SendTimer.Interval = My.Settings.MailCheckInterval * 1000 * 60 '分単位
@@ -348,10 +348,10 @@ Partial Public Class MainForm
         End Try
     End Sub
     ''' <summary>
-    ''' Button2_Click
+    ''' btnRcvMail_Click
     ''' </summary>
     ''' <remarks>メール受信処理</remarks>
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRcvMail.Click
+    Private Sub btnRcvMail_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRcvMail.Click
         Dim intMaxCnt As Integer 'メール件数
         Try
             Me.SendTimer.Stop()
@@ -371,10 +371,10 @@ Partial Public Class MainForm
         End Try
     End Sub
     ''' <summary>
-    ''' Button1_Click
+    ''' btnMailFile_Click
     ''' </summary>
     ''' <remarks>読込ファイル選択</remarks>
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMailFile.Click
+    Private Sub btnMailFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMailFile.Click
         Dim strArray() As String
         ReDim strArray(0)
         Try
@@ -457,7 +457,7 @@ Partial Public Class MainForm
         Try
             Dim intLoop As Integer, intRet As Integer
 
-            Dim http As BASP21Lib.Basp21 = New BASP21Lib.Basp21Class()
+            Dim objBasp As BASP21Lib.Basp21 = New BASP21Lib.Basp21Class()
             Dim ret = Nothing
             Dim strFile As String
 
@@ -470,8 +470,8 @@ Partial Public Class MainForm
                 System.IO.Directory.CreateDirectory(strerrFolderPath)
             End If
             '処理件数を取得
-            ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "STAT", strFolderPath)
-            If Type.GetTypeCode(ret.GetType()) = TypeCode.String OrElse http.Result < 0 Then
+            ret = objBasp.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "STAT", strFolderPath)
+            If Type.GetTypeCode(ret.GetType()) = TypeCode.String OrElse objBasp.Result < 0 Then
                 Dim stb As New Text.StringBuilder
                 stb.Append("* date Time:" & Now.ToString("yyyy/MM/dd HH:mm:ss"))
                 stb.AppendLine("* error    :BASP Error　Error No=>" & ret)
@@ -485,7 +485,7 @@ Partial Public Class MainForm
                 Dim intCnt As Integer = Math.Min(100, intMaxCnt - intLoop + 1)
                 Dim intFirst As Integer = IIf(Me.chkMailDel.Checked, 1, intLoop)
                 'メールデータの取り込み
-                ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "SAVE " & intFirst & "-" & (intFirst + intCnt - 1), strFolderPath)
+                ret = objBasp.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "SAVE " & intFirst & "-" & (intFirst + intCnt - 1), strFolderPath)
                 For Each strFile In ret '100件分スクロール
                     'Eメール項目情報の格納
                     intRet = fItemSave(strFile)
@@ -518,7 +518,7 @@ Partial Public Class MainForm
                 Next
                 'メールデータの削除
                 If Me.chkMailDel.Checked = True Then
-                    ret = http.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "DELE 1-" & intCnt, strFolderPath)
+                    ret = objBasp.RcvMail(My.Settings.POP3ServerName & ":110", My.Settings.mail_user, My.Settings.mail_pass, "DELE 1-" & intCnt, strFolderPath)
                 End If
             Next
 
@@ -535,7 +535,7 @@ Partial Public Class MainForm
         Dim db As New DataBase(My.Settings.ConnectionString)
         '変数定義
         Dim intTelegramIdx As Integer
-        Dim http As BASP21Lib.Basp21 = New BASP21Lib.Basp21Class()
+        Dim objBasp As BASP21Lib.Basp21 = New BASP21Lib.Basp21Class()
         Dim ret = Nothing
         Dim strLine As String, strKey As String = "", strMailAddress As String = "", strRet As String, strTemp As String = ""
         Dim strTo As String = ""
@@ -555,7 +555,7 @@ Partial Public Class MainForm
                 IO.Directory.CreateDirectory(strTempPath)
             End If
 
-            ret = http.ReadMail(strFile, , strTempPath)
+            ret = objBasp.ReadMail(strFile, , strTempPath)
 
             For Each strLine In ret
                 strRet = strLine.ToUpper.PadRight("Subject:".Length)
@@ -866,7 +866,7 @@ Partial Public Class MainForm
 
 #End Region
 
-    Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEncryptionTest.Click
+    Private Sub btnEncryptionTest_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEncryptionTest.Click
 
         Dim cont As New Cryptogram()
         Dim strCode As String = ""

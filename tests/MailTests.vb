@@ -6,7 +6,7 @@ Public Class MailTests
     Public Sub New()
         Mailbox(empty:=True)
         If Directory.Exists(readFolder) Then Directory.Delete(readFolder, True)
-        Settings.AutoCheckFlg = 0
+        Settings.AutoCheckFlg = EMA.GlobalConstant.AutoCheckFlg.MtCheck
         Settings.ErrMail_save = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Settings.LogPath = Settings.ErrMail_save & ".log"
     End Sub
@@ -58,7 +58,7 @@ Public Class MailTests
     Public Sub AutoCheckFilesWithoutMessageAndShowsErrorWhenLoginFails()
         Dim db As String = NewDatabase(Sender)
         Deliver(ReportMail(Sender, "ReportMakerReport"))
-        Settings.AutoCheckFlg = 1
+        Settings.AutoCheckFlg = EMA.GlobalConstant.AutoCheckFlg.AtCheck
         Using form As New EMA.MainForm()
             form.Show()
             form.chkMailDel.Checked = False

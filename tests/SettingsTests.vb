@@ -1,4 +1,4 @@
-' The settings dialog (E4), help (E5) and the log (E9).
+' The settings dialog, help and the log.
 Public Class SettingsTests
 
     Public Sub New()
@@ -8,7 +8,7 @@ Public Class SettingsTests
         Settings.POP3ServerName = "127.0.0.1"
         Settings.mdbFilePath = ".\mdb\NewReport.mdb"
         Settings.MailCheckInterval = 5
-        Settings.AutoCheckFlg = 1
+        Settings.AutoCheckFlg = EMA.GlobalConstant.AutoCheckFlg.AtCheck
         Settings.LogPath = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"), "sub", "ErrMail.log")
     End Sub
 

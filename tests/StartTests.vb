@@ -2,7 +2,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartOpensMainWindowWithTimerFromSettings()
-        Settings.AutoCheckFlg = 1
+        Settings.AutoCheckFlg = EMA.GlobalConstant.AutoCheckFlg.AtCheck
         Settings.MailCheckInterval = 2
         Dim app As New EMA.My.MyApplication()
         Dim form As EMA.MainForm = Nothing

@@ -14,10 +14,10 @@ Public Class IniFileSetting
             Me.txtPop3ServerName.Text = My.Settings.POP3ServerName
             ' Only 1 and 0 are mapped. Any other stored value leaves the designer default, with
             ' auto checked.
-            If My.Settings.AutoCheckFlg = 1 Then
+            If My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck Then
                 Me.ribAtCheck.Checked = True
                 Me.ribMtCheak.Checked = False
-            ElseIf My.Settings.AutoCheckFlg = 0 Then
+            ElseIf My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.MtCheck Then
                 Me.ribAtCheck.Checked = False
                 Me.ribMtCheak.Checked = True
             End If
@@ -64,9 +64,9 @@ Public Class IniFileSetting
             Dim bChkAuto As Boolean = True
             '選択状態に応じてAutoCheckFlgを設定
             If bChkAuto = Me.ribAtCheck.Checked Then
-                My.Settings.AutoCheckFlg = 1
+                My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck
             Else
-                My.Settings.AutoCheckFlg = 0
+                My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.MtCheck
             End If
             ' Validation only checks that this field is non-empty, so a value CInt cannot convert
             ' throws here. The exception skips Save and Close, and shows the error instead.

@@ -316,7 +316,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.lblMsg.Text = String.Empty
-        If My.Settings.AutoCheckFlg = 1 Then
+        If My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck Then
             Me.SendTimer.Interval = My.Settings.MailCheckInterval * 1000 * 60 '分単位
         Else
             Me.SendTimer.Stop()
@@ -364,7 +364,7 @@ Partial Public Class MainForm
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            If My.Settings.AutoCheckFlg = 1 Then
+            If My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck Then
                 Me.SendTimer.Start()
             End If
             Cursor.Current = Cursors.Default
@@ -404,7 +404,7 @@ Partial Public Class MainForm
             Dim fg As New IniFileSetting
             fg.ShowDialog()
             Me.SendTimer.Interval = My.Settings.MailCheckInterval * 1000 * 60 '分単位
-            If My.Settings.AutoCheckFlg = 1 Then
+            If My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck Then
                 Me.SendTimer.Start()
             End If
         Catch ex As Exception
@@ -630,7 +630,7 @@ Partial Public Class MainForm
                     Case CS_INFO_FILE.ToUpper
                         strTemp = IO.File.ReadAllText(strLine, System.Text.Encoding.UTF8)
                         Dim data = System.Convert.FromBase64String(strTemp)
-                        If strBody(0).Split(":")(1) = 0 Then
+                        If strBody(0).Split(":")(1) = em_Encryption.CodeOff Then
                             'OFFの場合
                             strTemp = System.Text.Encoding.UTF8.GetString(data)
                         Else
@@ -707,10 +707,12 @@ Partial Public Class MainForm
                 For intLoop As Integer = 0 To strTelegramDb_H.Count - 1 Step 1
                     intTelegramIdx = Array.IndexOf(strTelegramDb, strTelegramDb_H(intLoop))
                     Select Case intTelegramIdx
-                        Case 21, 22, 23, 24, 119, 120, 124, 125, 126, 127
+                        Case em_Telegram.text021, em_Telegram.text022, em_Telegram.text023, em_Telegram.text024, em_Telegram.text183, em_Telegram.text184, _
+                             em_Telegram.text188, em_Telegram.text189, em_Telegram.text190, em_Telegram.text191
                             '自由記述
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarChar, arlTelegram(intTelegramIdx))
-                        Case 1, 131, 132, 133, 134, 135, 229
+                        Case em_Telegram.text001, em_Telegram.text195, em_Telegram.text196, em_Telegram.text197, em_Telegram.text198, em_Telegram.text199, _
+                             em_Telegram.text353
                             '時刻
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarWChar, arlTelegram(intTelegramIdx))
                         Case Else
@@ -755,10 +757,21 @@ Partial Public Class MainForm
                 For intLoop As Integer = 0 To strTelegramDb_B.Count - 1 Step 1
                     intTelegramIdx = Array.IndexOf(strTelegramDb, strTelegramDb_B(intLoop))
                     Select Case intTelegramIdx
-                        Case 57, 58, 59, 60, 61, 62, 63, 64, 65, 66, 67, 68, 69, 70, 71, 72, 73, 74, 75, 76, 77, 78, 79, 80, 81, 82, 83, 84, 85, 86, 121
+                        Case em_Telegram.text081, em_Telegram.text082, em_Telegram.text083, em_Telegram.text084, em_Telegram.text085, em_Telegram.text086, _
+                             em_Telegram.text087, em_Telegram.text088, em_Telegram.text089, em_Telegram.text090, em_Telegram.text091, em_Telegram.text092, _
+                             em_Telegram.text093, em_Telegram.text094, em_Telegram.text095, em_Telegram.text096, em_Telegram.text097, em_Telegram.text098, _
+                             em_Telegram.text099, em_Telegram.text100, em_Telegram.text101, em_Telegram.text102, em_Telegram.text103, em_Telegram.text104, _
+                             em_Telegram.text105, em_Telegram.text106, em_Telegram.text107, em_Telegram.text108, em_Telegram.text109, em_Telegram.text110, _
+                             em_Telegram.text185
                             '数値　計上
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarChar, arlTelegram(intTelegramIdx))
-                        Case 3, 4, 5, 6, 7, 8, 128, 137, 138, 139, 140, 141, 142, 143, 144, 145, 146, 147, 148, 149, 150, 151, 152, 153, 154, 155, 156, 157, 158, 159, 160, 161, 162, 163, 164, 165, 166
+                        Case em_Telegram.text003, em_Telegram.text004, em_Telegram.text005, em_Telegram.text006, em_Telegram.text007, em_Telegram.text008, _
+                             em_Telegram.text192, em_Telegram.text201, em_Telegram.text202, em_Telegram.text203, em_Telegram.text204, em_Telegram.text205, _
+                             em_Telegram.text206, em_Telegram.text207, em_Telegram.text208, em_Telegram.text209, em_Telegram.text210, em_Telegram.text211, _
+                             em_Telegram.text212, em_Telegram.text213, em_Telegram.text214, em_Telegram.text215, em_Telegram.text216, em_Telegram.text217, _
+                             em_Telegram.text218, em_Telegram.text219, em_Telegram.text220, em_Telegram.text221, em_Telegram.text222, em_Telegram.text223, _
+                             em_Telegram.text224, em_Telegram.text225, em_Telegram.text226, em_Telegram.text227, em_Telegram.text228, em_Telegram.text229, _
+                             em_Telegram.text230
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarWChar, arlTelegram(intTelegramIdx))
                         Case Else
                             '全てのケース
@@ -790,10 +803,21 @@ Partial Public Class MainForm
                 For intLoop As Integer = 0 To strTelegramDb_L.Count - 1 Step 1
                     intTelegramIdx = Array.IndexOf(strTelegramDb, strTelegramDb_L(intLoop))
                     Select Case intTelegramIdx
-                        Case 26, 27, 28, 29, 30, 31, 32, 33, 34, 35, 36, 37, 38, 39, 40, 41, 42, 43, 44, 45, 46, 47, 48, 49, 50, 51, 52, 53, 54, 55, 122
+                        Case em_Telegram.text030, em_Telegram.text031, em_Telegram.text032, em_Telegram.text033, em_Telegram.text034, em_Telegram.text035, _
+                             em_Telegram.text036, em_Telegram.text037, em_Telegram.text038, em_Telegram.text039, em_Telegram.text040, em_Telegram.text041, _
+                             em_Telegram.text042, em_Telegram.text043, em_Telegram.text044, em_Telegram.text045, em_Telegram.text046, em_Telegram.text047, _
+                             em_Telegram.text048, em_Telegram.text049, em_Telegram.text050, em_Telegram.text051, em_Telegram.text052, em_Telegram.text053, _
+                             em_Telegram.text054, em_Telegram.text055, em_Telegram.text056, em_Telegram.text057, em_Telegram.text058, em_Telegram.text059, _
+                             em_Telegram.text186
                             '数値　計上
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarChar, arlTelegram(intTelegramIdx))
-                        Case 9, 10, 11, 12, 13, 14, 129, 167, 168, 169, 170, 171, 172, 173, 174, 175, 176, 177, 178, 179, 180, 181, 182, 183, 184, 185, 186, 187, 188, 189, 190, 191, 192, 193, 194, 195, 196
+                        Case em_Telegram.text009, em_Telegram.text010, em_Telegram.text011, em_Telegram.text012, em_Telegram.text013, em_Telegram.text014, _
+                             em_Telegram.text193, em_Telegram.text251, em_Telegram.text252, em_Telegram.text253, em_Telegram.text254, em_Telegram.text255, _
+                             em_Telegram.text256, em_Telegram.text257, em_Telegram.text258, em_Telegram.text259, em_Telegram.text260, em_Telegram.text261, _
+                             em_Telegram.text262, em_Telegram.text263, em_Telegram.text264, em_Telegram.text265, em_Telegram.text266, em_Telegram.text267, _
+                             em_Telegram.text268, em_Telegram.text269, em_Telegram.text270, em_Telegram.text271, em_Telegram.text272, em_Telegram.text273, _
+                             em_Telegram.text274, em_Telegram.text275, em_Telegram.text276, em_Telegram.text277, em_Telegram.text278, em_Telegram.text279, _
+                             em_Telegram.text280
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarWChar, arlTelegram(intTelegramIdx))
                         Case Else
                             '全てのケース
@@ -826,10 +850,21 @@ Partial Public Class MainForm
                 For intLoop As Integer = 0 To strTelegramDb_S.Count - 1 Step 1
                     intTelegramIdx = Array.IndexOf(strTelegramDb, strTelegramDb_S(intLoop))
                     Select Case intTelegramIdx
-                        Case 87, 88, 89, 90, 91, 92, 93, 94, 95, 96, 97, 98, 99, 100, 101, 102, 103, 104, 105, 106, 107, 108, 109, 110, 111, 112, 113, 114, 115, 116, 123
+                        Case em_Telegram.text131, em_Telegram.text132, em_Telegram.text133, em_Telegram.text134, em_Telegram.text135, em_Telegram.text136, _
+                             em_Telegram.text137, em_Telegram.text138, em_Telegram.text139, em_Telegram.text140, em_Telegram.text141, em_Telegram.text142, _
+                             em_Telegram.text143, em_Telegram.text144, em_Telegram.text145, em_Telegram.text146, em_Telegram.text147, em_Telegram.text148, _
+                             em_Telegram.text149, em_Telegram.text150, em_Telegram.text151, em_Telegram.text152, em_Telegram.text153, em_Telegram.text154, _
+                             em_Telegram.text155, em_Telegram.text156, em_Telegram.text157, em_Telegram.text158, em_Telegram.text159, em_Telegram.text160, _
+                             em_Telegram.text187
                             '数値　計上
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarChar, arlTelegram(intTelegramIdx))
-                        Case 15, 16, 17, 18, 19, 20, 130, 197, 198, 199, 200, 201, 202, 203, 204, 205, 206, 207, 208, 209, 210, 211, 212, 213, 214, 215, 216, 217, 218, 219, 220, 221, 222, 223, 224, 225, 226
+                        Case em_Telegram.text015, em_Telegram.text016, em_Telegram.text017, em_Telegram.text018, em_Telegram.text019, em_Telegram.text020, _
+                             em_Telegram.text194, em_Telegram.text301, em_Telegram.text302, em_Telegram.text303, em_Telegram.text304, em_Telegram.text305, _
+                             em_Telegram.text306, em_Telegram.text307, em_Telegram.text308, em_Telegram.text309, em_Telegram.text310, em_Telegram.text311, _
+                             em_Telegram.text312, em_Telegram.text313, em_Telegram.text314, em_Telegram.text315, em_Telegram.text316, em_Telegram.text317, _
+                             em_Telegram.text318, em_Telegram.text319, em_Telegram.text320, em_Telegram.text321, em_Telegram.text322, em_Telegram.text323, _
+                             em_Telegram.text324, em_Telegram.text325, em_Telegram.text326, em_Telegram.text327, em_Telegram.text328, em_Telegram.text329, _
+                             em_Telegram.text330
                             db.psSetParameter("@text" & strTelegramDb(intTelegramIdx), OleDbType.VarWChar, arlTelegram(intTelegramIdx))
                         Case Else
                             '全てのケース

@@ -59,11 +59,9 @@ Public Class IniFileSetting
             My.Settings.mail_user = Me.txtMailAddress.Text
             My.Settings.mail_pass = Me.txtMailAccountPass.Text
             My.Settings.POP3ServerName = Me.txtPop3ServerName.Text
-            ' bChkAuto is always True, so this compares the auto radio alone. The manual radio is
-            ' never read, and 0 is stored whenever auto is unchecked.
-            Dim bChkAuto As Boolean = True
+            ' The manual radio is never read: MtCheck is stored whenever auto is unchecked.
             '選択状態に応じてAutoCheckFlgを設定
-            If bChkAuto = Me.ribAtCheck.Checked Then
+            If Me.ribAtCheck.Checked Then
                 My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.AtCheck
             Else
                 My.Settings.AutoCheckFlg = GlobalConstant.AutoCheckFlg.MtCheck

@@ -375,8 +375,6 @@ Partial Public Class MainForm
     ''' </summary>
     ''' <remarks>読込ファイル選択</remarks>
     Private Sub btnMailFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMailFile.Click
-        Dim strArray() As String
-        ReDim strArray(0)
         Try
             If Me.OpenFileDialog1.ShowDialog <> DialogResult.Cancel Then
                 Cursor.Current = Cursors.WaitCursor
@@ -441,7 +439,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub ヘルプLToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ヘルプLToolStripButton.Click
         Try
-            Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath() + "\CareReport2.1　English Manual.pdf")
+            System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath() + "\CareReport2.1　English Manual.pdf")
         Catch ex As Exception
             Dim stb As New Text.StringBuilder
             stb.AppendLine("* error    :" & ex.ToString)
@@ -874,7 +872,6 @@ Partial Public Class MainForm
                 db.pfExecuteNonQuery(stb.ToString)
 
                 db.psCommit()
-                Dim dt As DateTime = Now
                 '成功したら添付ファイルを移動
                 If Not IO.Directory.Exists(My.Settings.TempFileDir) Then
                     IO.Directory.CreateDirectory(My.Settings.TempFileDir)

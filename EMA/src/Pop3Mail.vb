@@ -65,7 +65,7 @@ Public Class Pop3Mail
                 For k = 0 To recvArea.Count - 1
                     HeaderTag = recvArea(k).Split(New Char() {":"c}, 2)
                     Select Case HeaderTag(0).ToUpper
-                        Case ("Subject").ToUpper
+                        Case "SUBJECT"
                             Dim objMail As New Pop3Mail
                             strSbj = objMail.fHeaderDataConv(HeaderTag(1).Trim)
                     End Select
@@ -194,20 +194,13 @@ Public Class Pop3Mail
         '"code ? encoding ? subject"へ変換
         Const TOKEN1 As String = "=?"
         Const TOKEN2 As String = "?="
-        Dim strStock As String = strTerget
-
-        Dim strBuff As String
-        Dim strTmp As String
         Dim strData As String
         Dim lstParts As ArrayList
 
         Try
 
             lstParts = New ArrayList
-            strBuff = strTerget
-
-            strTmp = strBuff.Replace("<", "") '<>を廃除する
-            strTerget = strTmp.Replace(">", "")
+            strTerget = strTerget.Replace("<", "").Replace(">", "") '<>を廃除する
 
             Dim p As Integer = strTerget.IndexOf(TOKEN1)
             If p < 0 Then

@@ -148,7 +148,7 @@ Public Class ComboBoxEx
     Protected Overrides Sub OnDrawItem(ByVal e As System.Windows.Forms.DrawItemEventArgs)
 
         Const MARGIN = 6
-        Dim TOKENDENTIFIER As Char
+        Dim MEMBER_SEPARATOR As Char
 
         Dim objPen As Pen = New Pen(Color.Brown)
         Dim objBrush As Brush
@@ -174,10 +174,10 @@ Public Class ComboBoxEx
 
         ' DisplayMember and DisplayMember2 must be in Table.Column form, and DataSource must be a
         ' DataSet. Without a dot, the (1) index below throws for every real item.
-        TOKENDENTIFIER = "."c
+        MEMBER_SEPARATOR = "."c
 
         '1項目目（コード等）と2項目目（名称）からテーブル名を取得
-        strTemp = Me.DisplayMember.Split(TOKENDENTIFIER)
+        strTemp = Me.DisplayMember.Split(MEMBER_SEPARATOR)
         'テーブル名
         strTableName = strTemp(0)
 
@@ -199,22 +199,22 @@ Public Class ComboBoxEx
                     ' the list order has to match the table's row order.
                     Case E_DISPLAYORDER.TYPE_MEMBER_MEMBER2
                         ' 1項目
-                        strDisplayMember1 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember.Split(TOKENDENTIFIER)(1)).ToString()
+                        strDisplayMember1 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember.Split(MEMBER_SEPARATOR)(1)).ToString()
                         ' 2項目
                         If Me.DisplayMember2 <> String.Empty Then
                             'DisplayMember2が設定されていれば項目取得
-                            strDisplayMember2 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember2.Split(TOKENDENTIFIER)(1)).ToString()
+                            strDisplayMember2 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember2.Split(MEMBER_SEPARATOR)(1)).ToString()
                         End If
                     ' This branch handles TYPE_MEMBER2_MEMBER: DisplayMember2 goes in the left
                     ' column and DisplayMember in the right. With DisplayMember2 empty, the left
                     ' column stays blank.
                     Case Else
                         ' 1項目
-                        strDisplayMember2 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember.Split(TOKENDENTIFIER)(1)).ToString()
+                        strDisplayMember2 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember.Split(MEMBER_SEPARATOR)(1)).ToString()
                         ' 2項目
                         If Me.DisplayMember2 <> String.Empty Then
                             'DisplayMember2が設定されていれば項目取得
-                            strDisplayMember1 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember2.Split(TOKENDENTIFIER)(1)).ToString()
+                            strDisplayMember1 = CType(DataSource, DataSet).Tables(strTableName).Rows(e.Index).Item(Me.DisplayMember2.Split(MEMBER_SEPARATOR)(1)).ToString()
                         End If
                 End Select
             End If

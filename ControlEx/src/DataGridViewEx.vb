@@ -204,13 +204,13 @@ Partial Public Class DataGridViewEx
             ' ToString("0000/00/00") inserts the slashes as literals, so 12345678 becomes
             ' "1234/56/78".
             If Integer.TryParse(chkStr, chkInt) AndAlso e.FormattedValue.ToString.Length = 8 Then
-                Dim Format1 As String = CType(e.FormattedValue, Integer).ToString("0000/00/00")
+                Dim strDate As String = CType(e.FormattedValue, Integer).ToString("0000/00/00")
                 Dim dtmTmp As DateTime = DateTime.MinValue
                 ' DateTime.TryParse uses the current culture. The editor text is replaced only
                 ' when the slashed form is a valid date, so 12345678 stays as typed. Any other
                 ' text, including shorter numbers, is left for the grid to parse, and so is a cell
                 ' left without editing, which has no editing control.
-                If DateTime.TryParse(Format1, dtmTmp) AndAlso Me.EditingControl IsNot Nothing Then
+                If DateTime.TryParse(strDate, dtmTmp) AndAlso Me.EditingControl IsNot Nothing Then
                     ' e.FormattedValue is read-only, so the new text goes into the editing
                     ' control. The grid takes the value from that control when it commits.
                     Me.EditingControl.Text = CType(e.FormattedValue, Integer).ToString("0000/00/00")

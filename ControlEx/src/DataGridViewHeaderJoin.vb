@@ -353,8 +353,8 @@ Public Class DataGridViewHeaderJoin
                 gb.Dispose()
             End Try
 
-            Dim [cType] As DataGridViewComboBoxColumnSeparator
-            [cType] = CType(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumnSeparator)
+            Dim separatorColumn As DataGridViewComboBoxColumnSeparator
+            separatorColumn = CType(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumnSeparator)
 
             'ボックスと矢印ボタンの境界線
 
@@ -363,29 +363,29 @@ Public Class DataGridViewHeaderJoin
             ' The divider sits 6 pixels in from the cell's left edge plus the width of
             ' TwoItemToOneLength X characters in the grid font. With 4 X's measuring 30 pixels and
             ' a cell left of 100, line_x is 136.
-            Dim test As SizeF = e.Graphics.MeasureString(New String("X"c, [cType].TwoItemToOneLength), Me.Font)
-            Dim line_x As Single = start_x + test.Width
+            Dim textSize As SizeF = e.Graphics.MeasureString(New String("X"c, separatorColumn.TwoItemToOneLength), Me.Font)
+            Dim line_x As Single = start_x + textSize.Width
             e.Graphics.DrawLine(Pens.Brown, line_x, e.CellBounds.Top + 1, line_x, e.CellBounds.Bottom - 3)
 
             If IsNothing(e.Value) = False AndAlso e.Value.ToString <> String.Empty Then
 
                 ' The second value is drawn only when the column has a DataSource and the cell
                 ' value is non-empty. Otherwise only the divider shows.
-                If IsNothing([cType].DataSource) = False Then
+                If IsNothing(separatorColumn.DataSource) = False Then
                     ' The value is drawn 3 pixels right of the divider, at a vertical position
                     ' that centres one line of text. A cell top of 40, height of 22 and text
                     ' height of 15 give 51 - 7.5 = 43.5.
                     Dim strposY As Single = e.CellBounds.Top + e.CellBounds.Height / 2
-                    test = e.Graphics.MeasureString(New String("X"c, 1), Me.Font)
-                    Dim strposX As Single = strposY - test.Height / 2
+                    textSize = e.Graphics.MeasureString(New String("X"c, 1), Me.Font)
+                    Dim strposTop As Single = strposY - textSize.Height / 2
                     e.Graphics.DrawString(CType(Me.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewComboBoxCellSeparator).Value2.ToString, e.CellStyle.Font, _
-                                         textBrush, line_x + 3, strposX)
+                                         textBrush, line_x + 3, strposTop)
                 End If
 
             End If
 
 
-            [cType] = Nothing
+            separatorColumn = Nothing
             ' The fill above already covers the background, so the remaining parts are painted
             ' over it without the background. Handled then stops the grid from repainting the
             ' cell.
@@ -1090,7 +1090,7 @@ Public Class DataGridViewHeaderJoin
             'ヘッダーの内側の矩形　結合するセルも一つに見せる
             Dim HedRect As New Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width - 1, e.CellBounds.Height - 1)
 
-            Dim BackColor As New SolidBrush(e.CellStyle.BackColor)
+            Dim backBrush As New SolidBrush(e.CellStyle.BackColor)
             'セル境界線の色と太さ
             Dim brushBorder As SolidBrush = New SolidBrush(GridColor)
             Dim ExternalLine As New Pen(brushBorder)
@@ -1174,12 +1174,12 @@ Public Class DataGridViewHeaderJoin
                     ' With visual styles, a vertical gradient from the control colour to
                     ' BorderColor is laid along the bottom.
                     If EnableHeadersVisualStyles = False Then
-                        Using BackLine As New Pen(BackColor)
+                        Using BackLine As New Pen(backBrush)
                             .DrawLine(BackLine, 0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2)
                             .DrawLine(BackLine, 0, e.CellBounds.Bottom - 2, Me.Width, e.CellBounds.Bottom - 2)
                         End Using
                     Else
-                        .FillRectangle(BackColor, New Rectangle(0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2))
+                        .FillRectangle(backBrush, New Rectangle(0, e.CellBounds.Top + 2, Me.Width, e.CellBounds.Top + 2))
                         'グラデーションカスタム
                         Using gb As New System.Drawing.Drawing2D.LinearGradientBrush(New RectangleF(0, e.CellBounds.Bottom - 5, Me.Width, 7), SystemColors.Control, Me.BorderColor, Drawing2D.LinearGradientMode.Vertical)
 
@@ -1195,7 +1195,7 @@ Public Class DataGridViewHeaderJoin
             Finally
                 ' Handled is set in Finally, so it holds even if drawing throws.
                 ExternalLine.Dispose()
-                BackColor.Dispose()
+                backBrush.Dispose()
                 InternalLine.Dispose()
                 brushBorder.Dispose()
                 headerColor.Dispose()

@@ -68,9 +68,9 @@ Public Sub New(ByVal container As System.ComponentModel.IContainer)
     'OnDateSelectedメソッド
     '------------------------------
     Protected Overrides Sub OnDateSelected(ByVal drevent As System.Windows.Forms.DateRangeEventArgs)
-        Dim Point As Point = Me.PointToClient(System.Windows.Forms.Cursor.Position)
+        Dim cursorPoint As Point = Me.PointToClient(System.Windows.Forms.Cursor.Position)
 
-        Select Case Me.HitTest(Point.X, Point.Y).HitArea
+        Select Case Me.HitTest(cursorPoint.X, cursorPoint.Y).HitArea
             ' The hit test on the cursor means only a click on a day cell fills the box and
             ' closes, including trailing days of the adjacent months. Other selections go to the
             ' base, which raises DateSelected; the date branch does not.

@@ -160,7 +160,6 @@ Public Class ComboBoxEx
         Dim strTableName As String
         Dim strDisplayMember1 As String = String.Empty
         Dim strDisplayMember2 As String = String.Empty
-        Dim strRetTemp As String = String.Empty
 
         '水平線位置と１と２の文字の開始位置計算
         ContentSize = e.Graphics.MeasureString(New String("X"c, Me.intTwoItemToOneLength), Me.Font)

@@ -213,7 +213,7 @@ Partial Public Class DataGridViewEx
                 If DateTime.TryParse(strDate, dtmTmp) AndAlso Me.EditingControl IsNot Nothing Then
                     ' e.FormattedValue is read-only, so the new text goes into the editing
                     ' control. The grid takes the value from that control when it commits.
-                    Me.EditingControl.Text = CType(e.FormattedValue, Integer).ToString("0000/00/00")
+                    Me.EditingControl.Text = strDate
 
                 End If
             End If
@@ -283,7 +283,7 @@ Partial Public Class DataGridViewEx
                 ' Font, not the cell style font, so a cell style with another font does not move
                 ' the line. A length of zero puts the line at left + 6, and a negative length
                 ' makes New String throw.
-                lineX += e.Graphics.MeasureString(New String("X", CType(.TwoItemToOneLength, Integer)), Me.Font).Width
+                lineX += e.Graphics.MeasureString(New String("X"c, .TwoItemToOneLength), Me.Font).Width
 
                 ' The separator line is drawn in every such cell, empty or not. It runs from 1
                 ' pixel below the top to 3 pixels above the bottom.
@@ -295,9 +295,9 @@ Partial Public Class DataGridViewEx
                     ' column has a DataSource. Its top is the vertical centre minus half the
                     ' height of one "X". For a cell at top 40 with height 22 the centre is 51, and
                     ' an "X" 14 high gives 44.
-                    paddingY = e.CellBounds.Top + CType((e.CellBounds.Height / 2), Single)
+                    paddingY = e.CellBounds.Top + e.CellBounds.Height / 2
 
-                    paddingY -= (e.Graphics.MeasureString(New String("X", CType(1, Integer)), Me.Font).Height / 2)
+                    paddingY -= (e.Graphics.MeasureString(New String("X"c, 1), Me.Font).Height / 2)
 
                     '背景を塗りつぶし、DisplayMember2を描画する
                     e.Graphics.DrawString(CType(Me.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewComboBoxCellSeparator).Value2.ToString, e.CellStyle.Font, fBrush, lineX + 3, paddingY)

@@ -306,7 +306,7 @@ Public Class DataGridViewHeaderJoin
                 ' e.FormattedValue keeps the digits; a cell left without editing keeps them too.
                 If DateTime.TryParse(strDate, daValue) AndAlso EditingControl IsNot Nothing Then
                     '日付として認識された場合
-                    EditingControl.Text = CInt(e.FormattedValue).ToString("0000/00/00")
+                    EditingControl.Text = strDate
                 End If
             End If
         End If
@@ -1075,7 +1075,6 @@ Public Class DataGridViewHeaderJoin
             Dim column, x, y As Integer
             Dim halfsize, width As Integer
             Dim headerColor As SolidBrush
-            Dim headerBorderColor As Pen
 
             column = e.ColumnIndex 'カレントセル列
             x = e.CellBounds.X     'カレントセル開始X座標 
@@ -1087,14 +1086,7 @@ Public Class DataGridViewHeaderJoin
 
             headerColor = New SolidBrush(e.CellStyle.BackColor)
 
-            'ヘッダーの内側の矩形　結合するセルも一つに見せる
-            Dim HedRect As New Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width - 1, e.CellBounds.Height - 1)
-
             Dim backBrush As New SolidBrush(e.CellStyle.BackColor)
-            'セル境界線の色と太さ
-            Dim brushBorder As SolidBrush = New SolidBrush(GridColor)
-            Dim ExternalLine As New Pen(brushBorder)
-
             Dim InternalLine As New Pen(BorderColor)
             Dim str_X As Integer
 
@@ -1194,10 +1186,8 @@ Public Class DataGridViewHeaderJoin
 
             Finally
                 ' Handled is set in Finally, so it holds even if drawing throws.
-                ExternalLine.Dispose()
                 backBrush.Dispose()
                 InternalLine.Dispose()
-                brushBorder.Dispose()
                 headerColor.Dispose()
 
                 'デフォルトの描画処理を行わない

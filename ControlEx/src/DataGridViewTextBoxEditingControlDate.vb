@@ -22,7 +22,7 @@ Public Class DataGridViewTextBoxEditingControlDate
                     MyEvent.Handled = True
                     Exit Sub
                 End If
-            Case Microsoft.VisualBasic.ChrW(8)     'BackSpace
+            Case ControlChars.Back
                 '処理なし
             Case Else
                 MyEvent.Handled = True

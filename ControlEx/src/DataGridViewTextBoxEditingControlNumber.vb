@@ -47,7 +47,7 @@ Public Class DataGridViewTextBoxEditingControlNumber
                     End If
                     Exit Sub
                 ' Backspace skips all checks.
-                Case Microsoft.VisualBasic.ChrW(8)     'BackSpace
+                Case ControlChars.Back
                     '処理なし
                     Exit Try
                 Case Else

@@ -72,7 +72,7 @@ Public Class TextBoxEx
             ' The key replaces the selection, so the checks look at the text without it.
             Dim strRest As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
             Select Case e.KeyChar
-                Case "0"c To "9"c, Microsoft.VisualBasic.ChrW(8)
+                Case "0"c To "9"c, ControlChars.Back
                 Case "-"c
                     ' Only a leading minus, and only once.
                     If (Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_INT AndAlso Me.stuInputDataControl <> E_INPUTDATACONTROL.TYPE_DEC) _

@@ -18,7 +18,7 @@ Public Class DataGridViewComboBoxEditingControlSeparator
         ' px, the divider sits at 76 and the second text starts at 79.
         Dim separatorX As Single = 6F + e.Graphics.MeasureString(New String("X"c, Me.TwoItemToOneLength), Me.Font).Width
 
-        Dim backBrush As Brush
+        Dim textBrush As Brush
 
         ' DataSet members are written "Table.Column". The part before the dot picks the table
         ' and the part after picks the column.
@@ -26,14 +26,13 @@ Public Class DataGridViewComboBoxEditingControlSeparator
 
         Dim strText As String = String.Empty
         Dim strText2 As String = String.Empty
-        Dim strText3 As String = String.Empty
         Try
             '選択されている場合はハイライト
             If ((e.State And DrawItemState.Selected) = DrawItemState.Selected) Then
                 ' The text brush contrasts with the highlighted background on selected items.
-                backBrush = SystemBrushes.HighlightText
+                textBrush = SystemBrushes.HighlightText
             Else
-                backBrush = SystemBrushes.WindowText
+                textBrush = SystemBrushes.WindowText
             End If
 
             'ハイライトの場合に、選択行時のタイミングで落ちる為、選択行以外の場合設定を通す
@@ -47,9 +46,7 @@ Public Class DataGridViewComboBoxEditingControlSeparator
                     strText = dr(Me.DisplayMember.Split(".")(1)).ToString
 
                     If Me.DisplayMember2 <> String.Empty Then
-                        Dim dr2 As DataRow = CType(Me.DataSource, DataSet).Tables(tableName).Rows(e.Index)
-
-                        strText2 = dr2(Me.DisplayMember2.Split(".")(1)).ToString
+                        strText2 = dr(Me.DisplayMember2.Split(".")(1)).ToString
 
                     End If
                 Else
@@ -67,11 +64,11 @@ Public Class DataGridViewComboBoxEditingControlSeparator
 
             ' Background first, so the text and divider are painted on top of it.
             e.DrawBackground()
-            e.Graphics.DrawString(strText, e.Font, backBrush, 3, e.Bounds.Y)
+            e.Graphics.DrawString(strText, e.Font, textBrush, 3, e.Bounds.Y)
 
             e.Graphics.DrawLine(System.Drawing.Pens.Brown, separatorX, e.Bounds.Top, separatorX, e.Bounds.Bottom)
 
-            e.Graphics.DrawString(strText2, e.Font, backBrush, separatorX + 3, e.Bounds.Y)
+            e.Graphics.DrawString(strText2, e.Font, textBrush, separatorX + 3, e.Bounds.Y)
 
         Catch ex As Exception
             Throw

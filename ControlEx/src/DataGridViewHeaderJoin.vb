@@ -157,10 +157,10 @@ Public Class DataGridViewHeaderJoin
             SrcTable = DirectCast(CurrentColumn.DataSource, DataSet).Tables(0)
             ' Single quotes in the selected value are doubled for the filter syntax. When no row
             ' matches, as when the list closes with nothing chosen, the cell is left as it is.
-            SrcRows = SrcTable.Select(CurrentColumn.ValueMember.Split(CChar(".")) _
+            SrcRows = SrcTable.Select(CurrentColumn.ValueMember.Split("."c) _
                 (1) & " = '" _
                 & Replace(CStr(DirectCast(sender, DataGridViewComboBoxEditingControl).SelectedValue), "'", "''") & "'")
-            If SrcRows.Length > 0 Then DestCell.Value = SrcRows(0).Item(CurrentColumn.ValueMember2.Split(CChar(".")) _
+            If SrcRows.Length > 0 Then DestCell.Value = SrcRows(0).Item(CurrentColumn.ValueMember2.Split("."c) _
                 (1))
         End If
 
@@ -248,9 +248,9 @@ Public Class DataGridViewHeaderJoin
             ' plain column names.
             Select Case True
                 Case TypeOf CurrentColumn.DataSource Is DataSet
-                    Splt = CurrentColumn.DisplayMember.Split(CChar("."))
+                    Splt = CurrentColumn.DisplayMember.Split("."c)
                     DisplayText = Splt(1)
-                    Splt = CurrentColumn.ValueMember.Split(CChar("."))
+                    Splt = CurrentColumn.ValueMember.Split("."c)
                     SelectedValue = Splt(1)
                     SourceTbl = CType(CurrentColumn.DataSource, DataSet).Tables(Splt(0))
                 Case TypeOf CurrentColumn.DataSource Is DataTable

@@ -64,21 +64,21 @@ Public Class CheckBoxEx
     ''' <returns>false:Import時と値が同じ true:異なっている（データ変更有り）</returns>
     Public Function OldNewDataCheck(Optional ByVal bolBackColorChange As Boolean = True) As Boolean
         Try
-            Dim bolChecked As Boolean
+            Dim bolRet As Boolean
             If Me.bolOldChecked = Me.Checked Then
                 '変更なし
-                bolChecked = False
+                bolRet = False
             Else
                 '変更あり
-                bolChecked = True
+                bolRet = True
             End If
 
             If bolBackColorChange = True Then
                 ' An unchanged state restores the captured colour, so toggling back clears the
                 ' highlight.
-                Me.BackColor = CType(IIf(Not bolChecked, Me.objDiffTextBackColorOld, Me.objDiffTextBackColor), Color)
+                Me.BackColor = CType(IIf(Not bolRet, Me.objDiffTextBackColorOld, Me.objDiffTextBackColor), Color)
             End If
-            Return bolChecked
+            Return bolRet
         Catch ex As Exception
             Throw
         End Try
